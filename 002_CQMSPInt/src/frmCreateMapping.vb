@@ -1,0 +1,158 @@
+Partial Public Class frmCreateMapping
+    ''' <summary>
+    ''' Cancelled stays True unless OK completes with both fields chosen.
+    ''' </summary>
+    Public Cancelled As Boolean = True
+    Public CQField As String = ""
+    Public MSPField As Integer = 0
+    Public Master As Integer = 0
+    Public DType As Integer = 1
+
+    Private mvarProjectProxy As ProjectProxy
+    Private mvarValidCQFields As Hashtable
+    Private mvarValidMSPFields As Hashtable
+    Private mvarCQRecordType As String
+    Private mvarWeChanged As Boolean = False
+
+    Public Sub New(ByVal proxy As ProjectProxy, ByVal CQRecordType As String)
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+        'Add any initialization after the InitializeComponent() call
+        I18N.InternationalizeForm(Me)
+        Me.btnHelp.Hide()
+        PopulateTextFields()
+
+        mvarProjectProxy = proxy
+        mvarCQRecordType = CQRecordType
+        ' The proxy must be stored before PopulateCQFields, which reads it.
+        mvarValidCQFields = mvarProjectProxy.FindMappableCQTaskFields(CQRecordType)
+        mvarValidMSPFields = mvarProjectProxy.FindMappableMSPTaskFields(CQRecordType)
+        PopulateCQFields()
+
+        Me.rbtnCQ.Checked = True
+
+
+    End Sub
+
+    Private Sub PopulateTextFields()
+        Me.rbtnAsk.Text = I18N.ResString("strPromptUser")
+        Me.rbtnCQ.Text = I18N.ResString("strClearQuestTakesPrecedence")
+        Me.rbtnMSP.Text = I18N.ResString("strMSPTakesPrecedence")
+        Me.btnOK.Text = I18N.ResString("strOK")
+        Me.btnCancel.Text = I18N.ResString("strCancel")
+        Me.btnHelp.Text = I18N.ResString("strHelp")
+        Me.lblCQField.Text = I18N.ResString("strCQFieldHeader")
+        Me.lblMSPField.Text = I18N.ResString("strMSPFieldHeader")
+        Me.lblDataType.Text = I18N.ResString("strCurrentDataType") & ": " & I18N.ResString("strDataTypeNA")
+    End Sub
+
+    Private Sub PopulateCQFields()
+        Dim Name As String
+
+        Me.lbxCQFields.Items.Clear()
+        For Each Name In mvarValidCQFields.Keys
+            ' Tracker fields that are already mapped are not offered again.
+            If Not mvarProjectProxy.ClearQuestTaskFieldIsMapped(mvarCQRecordType, Name) Then
+                Me.lbxCQFields.Items.Add(Name)
+            End If
+        Next Name
+    End Sub
+
+    Private Sub PopulateMSPFields(ByVal dtype As Integer)
+        Dim i As Integer
+        Dim Name As String
+
+        ' Rebuilt on every tracker selection, which drops any earlier MSP selection.
+        Me.lbxMSPFields.Items.Clear()
+        For Each i In mvarValidMSPFields.Keys
+            If Not mvarProjectProxy.ProjectTaskFieldIsMapped(mvarCQRecordType, i) Then
+                ' An MSP field of type 20 accepts any tracker type except 4 (date/time), and MSP
+                ' type 5 accepts tracker type 3; other types must match exactly.
+                If mvarValidMSPFields.Item(i) = dtype _
+                 Or (mvarValidMSPFields.Item(i) = 20 And dtype <> 4) _
+                 Or (mvarValidMSPFields.Item(i) = 5 And dtype = 3) Then
+                    Name = mvarProjectProxy.GetFieldName(i)
+                    Me.lbxMSPFields.Items.Add(Name)
+                End If
+            End If
+        Next i
+    End Sub
+
+    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+        Me.Cancelled = True
+        Me.Hide()
+    End Sub
+
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        Dim cqf As String
+        Dim mspf As Integer
+        Dim mspfName As String
+        Dim i As Integer
+
+        If Me.lbxCQFields.SelectedItem Is Nothing _
+         Or Me.lbxMSPFields.SelectedItem Is Nothing Then
+            Beep()
+        Else
+            cqf = CType(Me.lbxCQFields.SelectedItem, String)
+            mspfName = CType(Me.lbxMSPFields.SelectedItem, String)
+
+            For Each i In mvarValidMSPFields.Keys
+                If mvarProjectProxy.GetFieldName(i) = mspfName Then
+                    Exit For
+                End If
+            Next i
+
+            ' The selected name was added from these same keys, so the loop exits on a match and i
+            ' holds that field's key.
+            mspf = i 'the only way to get there is to find a match!
+
+            Me.CQField = cqf
+            Me.MSPField = mspf
+            ' Master is 0 to ask the user, 1 when the tracker wins and 2 when the plan wins.
+            Me.Master = 0
+            If Me.rbtnCQ.Checked Then Me.Master = 1
+            If Me.rbtnMSP.Checked Then Me.Master = 2
+
+            ' A tracker field of type 20 is recorded as type 1 (string).
+            If mvarValidCQFields.Item(Me.CQField) = 20 Then
+                Me.DType = 1
+            Else
+                Me.DType = mvarValidCQFields.Item(Me.CQField)
+                ' A tracker type 3 field paired with an MSP type 5 field is recorded as type 5.
+                If Me.DType = 3 And mvarValidMSPFields.Item(Me.MSPField) = 5 _
+                 Then Me.DType = 5
+            End If
+
+            Me.Cancelled = False
+            ' Hide rather than close, so the caller can still read the public result fields.
+            Me.Hide()
+        End If
+    End Sub
+
+    Private Sub btnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHelp.Click
+        MsgBox("Help!")
+    End Sub
+
+    Private Sub lbxCQFields_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbxCQFields.SelectedIndexChanged
+        Dim typeName As String
+        Dim dtype As Integer
+
+        dtype = CType(mvarValidCQFields.Item(Me.lbxCQFields.SelectedItem), Integer)
+        PopulateMSPFields(dtype)
+        If dtype = 3 Or dtype = 5 Then
+            typeName = I18N.ResString("strDataTypeInteger")
+        ElseIf dtype = 1 Then
+            typeName = I18N.ResString("strDataTypeString")
+        ElseIf dtype = 4 Then
+            typeName = I18N.ResString("strDataTypeDateTime")
+        ElseIf dtype = 20 Then
+            typeName = I18N.ResString("strDataTypeSpecial")
+        Else
+            typeName = I18N.ResString("strDataTypeNA")
+        End If
+        Me.lblDataType.Text = I18N.ResString("strCurrentDataType") & ": " & typeName
+    End Sub
+End Class
