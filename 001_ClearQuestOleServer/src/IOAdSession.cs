@@ -119,6 +119,8 @@ namespace ClearQuestOleServer
         object GetWorkSpace();
         [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(0x2c)]
         void ClearNameValues();
+        [DispId(0x2a), System.Runtime.CompilerServices.IndexerName("NameValue")]
+        object this[[MarshalAs(UnmanagedType.BStr)] string Name] { [return: MarshalAs(UnmanagedType.Struct)] [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)] get; [param: MarshalAs(UnmanagedType.Struct)] [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)] set; }
         [DispId(0x2d), MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)]
         [return: MarshalAs(UnmanagedType.BStr)]
         string FireRecordScriptAlias([MarshalAs(UnmanagedType.IDispatch)] object entity, [MarshalAs(UnmanagedType.BStr)] string editActionName);
