@@ -124,7 +124,7 @@ Public Class ClearQuestExporter
 		' The project is saved only when at least one new record was committed, so cleared broken
 		' links alone are not saved.
 		If atleastoneexported Then
-			mvarProjectProxy.Save(I18N.ResString("strSave"), I18N.ResString("strExportSave"))
+			mvarProjectProxy.Save("strSave", "strExportSave")
 		End If
 wrapup:
 		' Reached on both the normal and the error path, so the cursor is always restored.

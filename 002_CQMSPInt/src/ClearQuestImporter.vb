@@ -64,6 +64,42 @@ Public Class ClearQuestImporter
 		frm.ShowDialog()
 	End Sub
 
+	''' <summary>
+	''' Run by the progress form. Records already linked to a task are only logged; each other
+	''' record becomes a new task. Cancel is checked between records.
+	''' </summary>
+	Public Function OnStart(ByVal frm As frmProgress)
+		Dim idx As Integer
+		Dim wascancel As System.Windows.Forms.Cursor
+		Dim sel As Object
+		Dim TP As TaskProxy
+
+		mvarCancel = False
+		wascancel = frm.Cursor
+		frm.Cursor = System.Windows.Forms.Cursors.WaitCursor
+		frm.progress.Minimum = 0
+		frm.progress.Maximum = mvarSelectedEntities.Count
+		For idx = 1 To mvarSelectedEntities.Count
+			System.Windows.Forms.Application.DoEvents()
+			If mvarCancel = True Then Exit For
+			frm.progress.Value = idx
+
+			sel = mvarSelectedEntities.Item(idx - 1)
+			If mvarLinkedTasks.ContainsKey(sel.DisplayName) Then
+				frm.LogMessage(I18N.ResStringFormatted("strExportTaskAlreadyLinked", mvarLinkedTasks(sel.DisplayName).Name, sel.DisplayName), False)
+			Else
+				' The proxy is set up for the record's type first, so its field proxies exist
+				' before the task is created.
+				TP = New TaskProxy()
+				TP.Init(mvarProjectProxy, sel.EntityDefName)
+				Import(frm, mvarProjectProxy.Session.GetEntity(sel.EntityDefName, sel.DisplayName), TP)
+			End If
+		Next
+
+		mvarProjectProxy.ApplyParentChildRelationships()
+		frm.Cursor = wascancel
+	End Function
+
 	Public Function OnStop(ByVal frm As frmProgress)
 		mvarCancel = True
 	End Function

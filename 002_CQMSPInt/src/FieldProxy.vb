@@ -553,3 +553,12 @@ Public Class FieldMapping
     Private mvarPrecedence As Integer
     Private mvarDataType As Integer
 End Class 'FieldMapping
+
+''' <summary>
+''' Who wins a conflict on a mapped field: ask the user, ClearQuest, or Project.
+''' </summary>
+Public Enum enumPrecedence
+    AskUserPrecedence = 0
+    CQPrecedence = 1
+    MSPPrecedence = 2
+End Enum

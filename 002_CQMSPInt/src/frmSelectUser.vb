@@ -1,6 +1,6 @@
 Imports Microsoft.VisualBasic
 Imports System
-Imports MSProject = Microsoft.Office.Interop.MSProject
+Imports MSProject
 
 ''' <summary>
 ''' Callers read Cancelled and CQUser once the dialog hides.
