@@ -321,7 +321,7 @@ IMPORTDONE:
             CustomFieldName = mvarProjectProxy.GetFieldName(MSPFieldID)
         End If
 
-        frm.LogMessage(I18N.ResStringFormatted("strImportCQChanged", CustomFieldName, CustomFieldName, tmpCQFieldValue, CQValue), True)
+        frm.LogMessage(I18N.ResStringFormatted("strImportCQChanged", CQFieldID, CustomFieldName, tmpCQFieldValue, CQValue), True)
         Return Nothing
 
 IMPORTNOCHANGE:
@@ -400,7 +400,7 @@ DATECONVERTED:
             mvarTaskProxy.Entity.SetFieldValue(CQFieldID, tmpMSPFieldValue)
 
             ' Let the user know that the CQ field changed both where, and from what to what
-            frm.LogMessage(I18N.ResStringFormatted("strExportMSPChanged", CQFieldID, tmpCQFieldValue, tmpMSPFieldValue, CQFieldID), True)
+            frm.LogMessage(I18N.ResStringFormatted("strExportMSPChanged", CustomFieldName, tmpCQFieldValue, tmpMSPFieldValue, CQFieldID), True)
 
             ' Set changed so that the task data will be saved out
             mvarTaskProxy.CQChanged = True
