@@ -149,26 +149,26 @@ Module ClearQuestInterface
 						' ...and assign our text strings to the recently renamed fields.
 						If fieldnames.taskCQID <> proxy.TaskCQEntityIDField Then
 							msproject.CustomFieldRename(fieldnames.taskCQID, I18N.ResString("strRecordID"))
-							msproject.CustomFieldProperties(fieldnames.taskCQID, MSProject.PjCustomFieldAttribute.pjFieldAttributeNone, CType(10, MSProject.PjSummaryCalc))
+							msproject.CustomFieldProperties(fieldnames.taskCQID, Global.MSProject.PjCustomFieldAttribute.pjFieldAttributeNone, CType(10, MSProject.PjSummaryCalc))
 						End If
 						If fieldnames.taskCQData <> proxy.TaskCQDataField Then
 							msproject.CustomFieldRename(fieldnames.taskCQData, I18N.ResString("strData"))
-							msproject.CustomFieldProperties(fieldnames.taskCQData, MSProject.PjCustomFieldAttribute.pjFieldAttributeNone, CType(10, MSProject.PjSummaryCalc))
+							msproject.CustomFieldProperties(fieldnames.taskCQData, Global.MSProject.PjCustomFieldAttribute.pjFieldAttributeNone, CType(10, MSProject.PjSummaryCalc))
 						End If
 						If fieldnames.taskCQData2 <> proxy.TaskCQDataField2 Then
 							msproject.CustomFieldRename(fieldnames.taskCQData2, I18N.ResString("strData2"))
-							msproject.CustomFieldProperties(fieldnames.taskCQData2, MSProject.PjCustomFieldAttribute.pjFieldAttributeNone, CType(10, MSProject.PjSummaryCalc))
+							msproject.CustomFieldProperties(fieldnames.taskCQData2, Global.MSProject.PjCustomFieldAttribute.pjFieldAttributeNone, CType(10, MSProject.PjSummaryCalc))
 						End If
 						If fieldnames.taskCQData3 <> proxy.TaskCQDataField3 Then
 							msproject.CustomFieldRename(fieldnames.taskCQData3, I18N.ResString("strData3"))
-							msproject.CustomFieldProperties(fieldnames.taskCQData3, MSProject.PjCustomFieldAttribute.pjFieldAttributeNone, CType(10, MSProject.PjSummaryCalc))
+							msproject.CustomFieldProperties(fieldnames.taskCQData3, Global.MSProject.PjCustomFieldAttribute.pjFieldAttributeNone, CType(10, MSProject.PjSummaryCalc))
 						End If
 						If fieldnames.taskCQType <> proxy.TaskCQEntityDefField Then
 							msproject.CustomFieldRename(fieldnames.taskCQType, I18N.ResString("strRecordType"))
 							If success Then
 								updatedcount = UpdateRecordTypeList(proxy, entdefs, fieldnames.taskCQType)
 							Else
-								msproject.CustomFieldProperties(fieldnames.taskCQType, MSProject.PjCustomFieldAttribute.pjFieldAttributeNone, CType(10, MSProject.PjSummaryCalc))
+								msproject.CustomFieldProperties(fieldnames.taskCQType, Global.MSProject.PjCustomFieldAttribute.pjFieldAttributeNone, CType(10, MSProject.PjSummaryCalc))
 							End If
 						End If
 

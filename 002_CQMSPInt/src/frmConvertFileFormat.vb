@@ -154,7 +154,7 @@ Public Class frmConvertFileFormat
 
 L0:
         On Error GoTo L1
-        formula = mvarApp.CustomFieldValueListGetItem(id, MSProject.PjValueListItem.pjValueListValue, 0)
+        formula = mvarApp.CustomFieldValueListGetItem(id, MSProject.PjValueListItem.pjValueListValue, 1)
         If formula <> "" Then Exit Sub
 
 L1:

@@ -131,7 +131,7 @@ Public Class frmSelectTaskColumns
 ErrorGettingFormula:
 
             On Error GoTo ErrorGettingValue
-            customFormula = mvarApp.CustomFieldValueListGetItem(id, MSProject.PjValueListItem.pjValueListValue, 0)
+            customFormula = mvarApp.CustomFieldValueListGetItem(id, MSProject.PjValueListItem.pjValueListValue, 1)
             If (customFormula <> "") Then
                 Exit Sub
             End If
