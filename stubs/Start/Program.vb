@@ -58,7 +58,7 @@ Public Class HostWindow
     ''' disabled disabled. When idle, the topmost modal form shown (or, with none, every form shown)
     ''' is enabled again.
     ''' </summary>
-    Private Sub EnableForms(ByVal sender As Object, ByVal e As EventArgs)
+    Public Shared Sub EnableForms(ByVal sender As Object, ByVal e As EventArgs)
         Dim shown As Form() = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).ToArray()
         Dim modal As Form = shown.LastOrDefault(Function(f) f.Modal)
         For Each f As Form In shown
