@@ -265,7 +265,7 @@ AddMapping_Error:
                     ' After Exit For, objm holds the mapping whose qualified key matches the
                     ' selected row.
                     For Each objm In mvarProjectProxy.TaskFieldMappings.Values
-                        If mvarCurrentCQRecordType & "." & objm.CQField = cqField Then Exit For
+                        If objm.CQRecordType & "." & objm.CQField = cqField Then Exit For
                     Next
                     mvarProjectProxy.RemoveTaskFieldMapping(mvarCurrentCQRecordType, objm.CQField, False)
                     mvarProjectProxy.SetFieldName(objm.MSPField, "")
