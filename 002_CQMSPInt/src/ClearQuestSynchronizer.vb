@@ -112,7 +112,7 @@ Public Class ClearQuestSynchronizer
                 tp.Init(Nothing, "")
                 tp.PrepareForDataExchange()
                 ' Mode 2 never opens the record for edit. The other modes need edit rights.
-                If (Mode <> 2) And tp.EditEntity Then
+                If (Mode <> 2) AndAlso tp.EditEntity Then
                     If tp.Synchronize(frm, Mode) Then
                         ' The record is committed only when it actually changed. Otherwise the
                         ' edit is reverted to release it.

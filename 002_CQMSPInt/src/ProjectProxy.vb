@@ -837,7 +837,7 @@ dne:
             If Not t Is Nothing Then
                 If Not t.Milestone And Not t.Name = "" Then
                     p.Task = t
-                    If Not p.CQEntityDef = "" And p.CQEntityID = "" Then
+                    If Not p.CQEntityDef = "" Then
                         toexport.Add(New TaskProxy(t, Me))
                     End If
                 End If
@@ -1858,11 +1858,11 @@ noset:
             Exit Function
         End If
 
-        ' No task holds the parent's record. A child that already has an outline parent keeps its
-        ' place; otherwise it is outdented until it reaches outline level 1.
+        ' No task holds the parent's record (or the record has no parent): the child is outdented
+        ' until it reaches outline level 1.
         If p Is Nothing Then
 
-            If Not oldp Is Nothing Then
+            If oldp Is Nothing Then
                 Exit Function
             End If
 

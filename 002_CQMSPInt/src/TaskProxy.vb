@@ -604,7 +604,7 @@ CommitError:
                 End If
             Next
             'to check if the owner changed
-            If mvarOwner <> ClearQuestInterface.GetEntityFieldString(mvarEntity, "Owner") Then
+            If owner <> ClearQuestInterface.GetEntityFieldString(mvarEntity, "Owner") Then
                 If PullOwnerFromCQ(frm1) = False Then
                     Return False
                 End If
@@ -836,7 +836,7 @@ deleteerror:
             frm.LogMessage(I18N.ResStringFormatted( _
                           "strExportMSPChanged", "Resources", _
                           EntOwner, OldOwner, "Owner"), True)
-            mvarOwnerCRC = GenCrc32(OldOwner)
+            mvarOwnerCRC = GenCrc32(MSPOwner.Name)
             Return True
         End If
 

@@ -23,10 +23,10 @@ Public Class frmConvertFileFormat
         ' Both tables must exist before InitializeListBoxes, because LoadTaskField adds to them.
         lstSelectedData = New Hashtable
         lstAvailableData = New Hashtable
-        Me.InitializeListBoxes()
 
         Me.taskCQData2 = 0
         Me.taskCQData3 = 0
+        Me.InitializeListBoxes()
 
         'We want to make the button visible once we've found more info on the
         'fields that need to be mapped.
@@ -252,8 +252,8 @@ L2:
         Dim len As Integer = Me.lstSelected.Items.Count()
 
         For index = 0 To len - 1
-            If Me.lstSelected.Items(index) = id Then
-                Me.lstSelected.Items.Remove(index)
+            If Me.lstSelectedData(Me.lstSelected.Items(index)) = id Then
+                Me.lstSelected.Items.RemoveAt(index)
                 Exit Sub
             End If
         Next

@@ -21,13 +21,13 @@ Public Class frmSelectTaskColumns
         ' Both tables must exist before InitializeListBoxes, because it adds to them.
         lstSelectedData = New Hashtable()
         lstAvailableData = New Hashtable()
-        InitializeListBoxes()
 
         taskCQID = 0
         taskCQType = 0
         taskCQData = 0
         taskCQData2 = 0
         taskCQData3 = 0
+        InitializeListBoxes()
 
         btnHelp.Hide()
     End Sub
@@ -308,8 +308,8 @@ SkipField:
         fieldCount = lstSelected.Items.Count
 
         For index = 0 To (fieldCount - 1)
-            If (lstSelected.Items.Item(index) = id) Then
-                lstSelected.Items.Remove(index)
+            If (lstSelectedData.Item(lstSelected.Items.Item(index)) = id) Then
+                lstSelected.Items.RemoveAt(index)
                 Exit Sub
             End If
         Next

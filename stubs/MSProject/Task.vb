@@ -81,13 +81,24 @@ Namespace MSProject
         End Function
 
         ''' <summary>
-        ''' The fields worked out from the project cannot be set, nor a summary task's start, finish
-        ''' and duration, which come from its subtasks: those raise error 1101.
+        ''' ID and Summary cannot be set, nor a summary task's start, finish and duration, which come
+        ''' from its subtasks: those raise error 1101. Resource Names replaces the task's assignments
+        ''' with the resources named (comma separated), adding a resource for a name not yet in the
+        ''' project.
         ''' </summary>
         Public Sub SetField(ByVal FieldID As PjField, ByVal Value As String)
             Select Case FieldID
-                Case PjField.pjTaskID, PjField.pjTaskSummary, PjField.pjTaskResourceNames
+                Case PjField.pjTaskID, PjField.pjTaskSummary
                     Err.Raise(1101, , "This field cannot be set.")
+                Case PjField.pjTaskResourceNames
+                    mvarAssignments.Clear()
+                    For Each n As String In Value.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
+                        Dim r As Resource = mvarProject.mvarResources.FirstOrDefault(Function(x) x.Name = n.Trim())
+                        If r Is Nothing Then r = mvarProject.Resources.Add(n.Trim())
+                        mvarAssignments.Add(New Assignment(Me, r))
+                    Next
+                    mvarProject.Changed()
+                    Exit Sub
                 Case PjField.pjTaskStart, PjField.pjTaskFinish, PjField.pjTaskDuration
                     If Summary Then Err.Raise(1101, , "A summary task's field cannot be set.")
             End Select

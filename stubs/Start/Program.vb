@@ -20,8 +20,8 @@ End Module
 ''' <summary>
 ''' The host's window. The Tools menu mirrors the "Tools" command bar (a popup becomes a submenu, a
 ''' button an item whose click raises the button's Click). The grid shows each task's ID, name
-''' (indented by outline level), resources and every field that has a custom name; the name and the
-''' custom fields can be edited. The selected cells are the application's ActiveSelection.
+''' (indented by outline level), resources, start, finish and every field that has a custom name; the
+''' name, start, finish and the custom fields can be edited. The selected cells are the application's ActiveSelection.
 ''' </summary>
 Public Class HostWindow
     Inherits Form
@@ -102,6 +102,8 @@ Public Class HostWindow
         AddColumn(MSProject.PjField.pjTaskID, "ID", True)
         AddColumn(MSProject.PjField.pjTaskName, "Name", False)
         AddColumn(MSProject.PjField.pjTaskResourceNames, "Resources", True)
+        AddColumn(MSProject.PjField.pjTaskStart, "Start", False)
+        AddColumn(MSProject.PjField.pjTaskFinish, "Finish", False)
         For Each f As MSProject.PjField In [Enum].GetValues(GetType(MSProject.PjField))
             Dim name As String = mvarApp.CustomFieldGetName(f)
             If name <> "" And Not mvarGrid.Columns.Contains(CStr(CInt(f))) Then AddColumn(f, name, False)
