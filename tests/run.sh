@@ -7,7 +7,7 @@ packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //'
 runner="$packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe"
 export MONO_IOMAP=all
 out=$(mktemp)
-xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" tests/CQMSPInt.Tests/bin/Debug/net48/CQMSPInt.Tests.dll -parallel none -noshadow 2>&1 | tee "$out"
+timeout 1200 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" tests/CQMSPInt.Tests/bin/Debug/net48/CQMSPInt.Tests.dll -parallel none -noshadow 2>&1 | tee "$out"
 status=$?
 total=$(sed -n 's/.*Total: \([0-9]*\),.*/\1/p' "$out" | tail -1)
 failed=$(sed -n 's/.*Total: [0-9]*, Errors: \([0-9]*\), Failed: \([0-9]*\),.*/\1 \2/p' "$out" | tail -1 | awk '{print $1 + $2}')

@@ -31,14 +31,6 @@ Public Class ExportTests
         Return XElement.Load(host.DataFile).<record>.Count()
     End Function
 
-    Friend Shared Function Start() As KeyValuePair(Of Type, Action(Of Form))
-        Return UI.OnForm(Of CQMSPInt.frmProgress)(Sub(f) f.btnStartStop.PerformClick())
-    End Function
-
-    Friend Shared Function Close() As KeyValuePair(Of Type, Action(Of Form))
-        Return UI.OnForm(Of CQMSPInt.frmProgress)(Sub(f) f.btnClose.PerformClick())
-    End Function
-
     <Fact>
     Public Sub ExportMakesARecordOfATaskAndLinksIt()
         Using host As New Host()
@@ -46,7 +38,7 @@ Public Class ExportTests
             Dim t As Task = AddTask(host, "Write the guide", "Activity")
             t.SetField(PjField.pjTaskStart, "2024-04-01 08:00")
             t.Assignments.Add(, host.Project.Resources.Add("bob").ID)
-            Assert.Equal({I18N.ResString("strExportSave")}, Export(host, Start(), UI.Answer("Cancel"), Close()))
+            Assert.Equal({I18N.ResString("strExportSave")}, Export(host, Host.Progress(), UI.Answer("Cancel")))
             Assert.Equal("Write the guide", Value(host, t, "Headline"))
             Assert.Equal("bob", Value(host, t, "Owner"))
             Assert.Equal("2024-04-01 08:00:00", Value(host, t, "am_planned_start_date"))
@@ -67,15 +59,7 @@ Public Class ExportTests
             Dim longName As String = New String("x"c, 120) & "abcdefghij"
             Dim t As Task = AddTask(host, longName, "Activity")
             Dim log As String = ""
-            Export(host, UI.OnForm(Of CQMSPInt.frmProgress)(Sub(f)
-                                                               f.cbxVerbose.Checked = True
-                                                               f.btnStartStop.PerformClick()
-                                                           End Sub),
-                   UI.Answer("Cancel"),
-                   UI.OnForm(Of CQMSPInt.frmProgress)(Sub(f)
-                                                         log = f.rtbLogVerbose.Text
-                                                         f.btnClose.PerformClick()
-                                                     End Sub))
+            Export(host, Host.Progress("cbxVerbose", Sub(f) log = f.rtbLogVerbose.Text), UI.Answer("Cancel"))
             Assert.Equal("SAMPL00000001", kept.GetField(PjField.pjTaskText1))
             Assert.Contains(I18N.ResStringFormatted("strExportTaskAlreadyLinked", "Plan", "SAMPL00000001"), log)
             Assert.Equal("", gone.GetField(PjField.pjTaskText1) & gone.GetField(PjField.pjTaskText2))
@@ -92,21 +76,21 @@ Public Class ExportTests
             Dim a As Task = AddTask(host, "Release notes", "Deliverable")
             Dim b As Task = AddTask(host, "Press kit", "Deliverable")
             Dim before As Integer = Records(host)
-            Assert.Equal({I18N.ResStringFormatted("strEntityHasRequiredFields", "Deliverable")}, Export(host, Start(), UI.Answer("No"), Close()))
+            Assert.Equal({I18N.ResStringFormatted("strEntityHasRequiredFields", "Deliverable")}, Export(host, Host.Progress(), UI.Answer("No")))
             Assert.Equal("", a.GetField(PjField.pjTaskText1) & b.GetField(PjField.pjTaskText1) & a.GetField(PjField.pjTaskText3))
             Assert.Equal(before, Records(host))
 
             ' Yes opens the record form: the first is submitted (its owner taken away there), the
             ' second cancelled.
             a.Assignments.Add(, host.Project.Resources.Add("bob").ID)
-            Export(host, Start(), UI.Answer("Yes"),
+            Export(host, Host.Progress(), UI.Answer("Yes"),
                    UI.OnForm(Of frmCQRecordForm)(Sub(f)
                                                      f.Controls("Priority").Text = "1-High"
                                                      f.Controls("Owner").Text = ""
                                                      f.btnSubmit.PerformClick()
                                                  End Sub),
                    UI.OnForm(Of frmCQRecordForm)(Sub(f) f.btnCancel.PerformClick()),
-                   UI.Answer("Cancel"), Close())
+                   UI.Answer("Cancel"))
             Assert.Equal("1-High", Value(host, a, "Priority"))
             Assert.Equal("Release notes", Value(host, a, "Headline"))
             Assert.Equal("", a.GetField(PjField.pjTaskResourceNames) & b.GetField(PjField.pjTaskText1))
@@ -120,12 +104,12 @@ Public Class ExportTests
             host.Link()
             Dim t As Task = AddTask(host, "Write the guide", "Activity")
             t.Assignments.Add(, host.Project.Resources.Add("carol").ID)
-            Export(host, Start(),
+            Export(host, Host.Progress(),
                    UI.OnForm(Of CQMSPInt.frmSelectUser)(Sub(f)
                                                            f.lbxUsers.SelectedItem = "alice"
                                                            f.btnMapUser.PerformClick()
                                                        End Sub),
-                   UI.Answer("Cancel"), Close())
+                   UI.Answer("Cancel"))
             Assert.Equal("alice", t.GetField(PjField.pjTaskResourceNames))
             Assert.Equal("alice", Value(host, t, "Owner"))
             Assert.StartsWith("owner=" & CQMSPInt.CRC.GenCrc32("alice") & " ", t.GetField(PjField.pjTaskText3))

@@ -40,6 +40,26 @@ Public Class Host
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Answers the progress dialog as a user does: ticks the named mode or option, clicks Start, waits
+    ''' until the run has ended (Close is enabled again; the dialogs the run opens are answered by
+    ''' the steps after this one), lets done look at the dialog, and closes it.
+    ''' </summary>
+    Public Shared Function Progress(Optional ByVal check As String = Nothing, Optional ByVal done As Action(Of CQMSPInt.frmProgress) = Nothing) As KeyValuePair(Of Type, Action(Of Form))
+        Return UI.OnForm(Of CQMSPInt.frmProgress)(
+            Sub(f)
+                If check IsNot Nothing Then CObj(f.Controls.Find(check, True)(0)).Checked = True
+                f.btnStartStop.PerformClick()
+                Do While f.btnStartStop.Enabled Or Not f.btnClose.Enabled Or Not f.Enabled
+                    Application.DoEvents()
+                    ProjectHost.HostWindow.EnableForms(Nothing, Nothing)
+                    Threading.Thread.Sleep(10)
+                Loop
+                If done IsNot Nothing Then done(f)
+                f.btnClose.PerformClick()
+            End Sub)
+    End Function
+
     Public Shared Sub ChooseFiveColumns(ByVal f As CQMSPInt.frmSelectTaskColumns)
         For i As Integer = 1 To 5
             f.lstAvailable.SelectedIndex = 0

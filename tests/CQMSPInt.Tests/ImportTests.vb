@@ -32,7 +32,7 @@ Public Class ImportTests
     Public Sub ImportMakesTasksOfTheTickedRecordsOnce()
         Using host As New Host()
             host.Link()
-            Import(host, Tick("SAMPL00000001", "SAMPL00000003"), ExportTests.Start(), ExportTests.Close())
+            Import(host, Tick("SAMPL00000001", "SAMPL00000003"), Host.Progress())
             Assert.Equal(2, host.Project.Tasks.Count)
             Dim t As Task = TaskOf(host, "SAMPL00000001")
             Assert.Equal(1, t.OutlineLevel)
@@ -49,7 +49,7 @@ Public Class ImportTests
             Assert.Equal(1, host.Project.Resources.Count)
 
             ' The same record again adds no second task.
-            Import(host, Tick("SAMPL00000001"), ExportTests.Start(), ExportTests.Close())
+            Import(host, Tick("SAMPL00000001"), Host.Progress())
             Assert.Equal(2, host.Project.Tasks.Count)
         End Using
     End Sub
@@ -65,21 +65,19 @@ Public Class ImportTests
 
             ' An owner with no resource of that name, the pool not empty: frmSelectResource.
             host.Project.Resources.Add("Robert")
-            Import(host, Tick("SAMPL00000002"), ExportTests.Start(),
+            Import(host, Tick("SAMPL00000002"), Host.Progress(),
                    UI.OnForm(Of CQMSPInt.frmSelectResource)(Sub(f)
                                                                f.lbxResources.SelectedItem = "Robert"
                                                                f.btnMapResource.PerformClick()
-                                                           End Sub),
-                   ExportTests.Close())
+                                                           End Sub))
             Assert.Equal("bob", TaskOf(host, "SAMPL00000002").GetField(PjField.pjTaskResourceNames))
             Assert.Equal(1, host.Project.Resources.Count)
 
             ' With parent/child linking on, a record lands under its parent's task.
             host.Project.CustomDocumentProperties.Item("ClearQuestIntegrationData:ParentChildMapping").Delete()
             host.Project.CustomDocumentProperties.Add("ClearQuestIntegrationData:ParentChildMapping", False, Office.MsoDocProperties.msoPropertyTypeString, "am_parent,1")
-            Import(host, Tick("SAMPL00000001", "SAMPL00000003"), ExportTests.Start(),
-                   UI.OnForm(Of CQMSPInt.frmSelectResource)(Sub(f) f.btnCreateResource.PerformClick()),
-                   ExportTests.Close())
+            Import(host, Tick("SAMPL00000001", "SAMPL00000003"), Host.Progress(),
+                   UI.OnForm(Of CQMSPInt.frmSelectResource)(Sub(f) f.btnCreateResource.PerformClick()))
             Assert.Equal("SAMPL00000001", TaskOf(host, "SAMPL00000003").OutlineParent.GetField(PjField.pjTaskText1))
             Assert.Equal(3, host.Project.Tasks.Count)
         End Using

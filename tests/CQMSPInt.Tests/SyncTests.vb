@@ -15,7 +15,7 @@ Public Class SyncTests
             SetValue(host, "SAMPL00000001", "Headline", "Plan the big release")
             t2.SetField(MSProject.PjField.pjTaskStart, "3/18/2024 8:00:00 AM")
 
-            Using ui As New UI(Progress("rbtnBoth"))
+            Using ui As New UI(Host.Progress("rbtnBoth"))
                 host.Click("ClearQuestSynchronize", ui)
             End Using
             Assert.Equal("Plan the big release", t1.Name)
@@ -50,7 +50,7 @@ Public Class SyncTests
                     If f.tbxCQValue.Text.EndsWith("3") Then f.rbtnMSP.Checked = True
                     f.btnOK.PerformClick()
                 End Sub)
-            Using ui As New UI(Progress("rbtnBoth"), choose, choose, choose)
+            Using ui As New UI(Host.Progress("rbtnBoth"), choose, choose, choose)
                 host.Click("ClearQuestSynchronize", ui)
             End Using
             Assert.Equal("CQ SAMPL00000001", Task(host, "SAMPL00000001").Name)
@@ -70,14 +70,14 @@ Public Class SyncTests
             Dim t As MSProject.Task = host.Project.Tasks(1)
             SetValue(host, "SAMPL00000001", "Headline", "CQ headline")
             t.Name = "MSP name"
-            Using ui As New UI(Progress("rbtnCQOnly"))
+            Using ui As New UI(Host.Progress("rbtnCQOnly"))
                 host.Click("ClearQuestSynchronize", ui)
             End Using
             Assert.Equal("MSP name", Value(host, "SAMPL00000001", "Headline"))
 
             SetValue(host, "SAMPL00000001", "Headline", "CQ headline")
             t.Name = "MSP name 2"
-            Using ui As New UI(Progress("rbtnMSPOnly"))
+            Using ui As New UI(Host.Progress("rbtnMSPOnly"))
                 host.Click("ClearQuestSynchronize", ui)
             End Using
             Assert.Equal("CQ headline", t.Name)
@@ -107,7 +107,7 @@ Public Class SyncTests
                                                 f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = rtf
                                                 UI.Click(f, "Save")
                                             End Sub)
-            Using ui As New UI(Progress("rbtnBoth", Sub(f)
+            Using ui As New UI(Host.Progress("rbtnBoth", Sub(f)
                                                         log = f.rtbLog.Text
                                                         f.cbxVerbose.Checked = True
                                                         verboseShown = f.rtbLogVerbose.Visible And Not f.rtbLog.Visible
@@ -139,7 +139,7 @@ Public Class SyncTests
                                                                    f.lbxUsers.SelectedItem = "bob"
                                                                    f.btnMapUser.PerformClick()
                                                                End Sub)
-            Using ui As New UI(Progress("rbtnBoth"), mapUser)
+            Using ui As New UI(Host.Progress("rbtnBoth"), mapUser)
                 host.Click("ClearQuestSynchronize", ui)
             End Using
             Assert.Equal("bob", Value(host, "SAMPL00000001", "Owner"))
@@ -147,14 +147,14 @@ Public Class SyncTests
 
             ' The task's owner changed since: it flows to the record.
             t.SetField(MSProject.PjField.pjTaskResourceNames, "alice")
-            Using ui As New UI(Progress("rbtnBoth"))
+            Using ui As New UI(Host.Progress("rbtnBoth"))
                 host.Click("ClearQuestSynchronize", ui)
             End Using
             Assert.Equal("alice", Value(host, "SAMPL00000001", "Owner"))
 
             ' The record's owner changed to a user with no resource: frmSelectResource creates one.
             SetValue(host, "SAMPL00000001", "Owner", "admin")
-            Using ui As New UI(Progress("rbtnBoth"), UI.OnForm(Of CQMSPInt.frmSelectResource)(Sub(f) f.btnCreateResource.PerformClick()))
+            Using ui As New UI(Host.Progress("rbtnBoth"), UI.OnForm(Of CQMSPInt.frmSelectResource)(Sub(f) f.btnCreateResource.PerformClick()))
                 host.Click("ClearQuestSynchronize", ui)
             End Using
             Assert.Equal("admin", t.GetField(MSProject.PjField.pjTaskResourceNames))
@@ -174,7 +174,7 @@ Public Class SyncTests
 
             ' The parent cleared in ClearQuest: the task moves to the top level, keeping its owner.
             SetValue(host, "SAMPL00000002", "am_parent", "")
-            Using ui As New UI(Progress("rbtnBoth"))
+            Using ui As New UI(Host.Progress("rbtnBoth"))
                 host.Click("ClearQuestSynchronize", ui)
             End Using
             Assert.Equal(1, Task(host, "SAMPL00000002").OutlineLevel)
@@ -182,7 +182,7 @@ Public Class SyncTests
 
             ' Indented again in Project: the record gets its parent back.
             Task(host, "SAMPL00000002").OutlineIndent()
-            Using ui As New UI(Progress("rbtnBoth"))
+            Using ui As New UI(Host.Progress("rbtnBoth"))
                 host.Click("ClearQuestSynchronize", ui)
             End Using
             Assert.Equal("SAMPL00000001", Value(host, "SAMPL00000002", "am_parent"))
@@ -197,28 +197,10 @@ Public Class SyncTests
                                        If ids.Any(Function(id) f.lstRecords.Items(i).ToString().StartsWith(id)) Then f.lstRecords.SetItemChecked(i, True)
                                    Next
                                    f.btnOK.PerformClick()
-                               End Sub), Progress("rbtnBoth"))
+                               End Sub), Host.Progress("rbtnBoth"))
             host.Click("ClearQuestImport", ui)
         End Using
     End Sub
-
-    ''' <summary>
-    ''' Answers the progress dialog: picks the mode, clicks Start, waits for the run to end, lets
-    ''' done look at the dialog, and closes it.
-    ''' </summary>
-    Private Shared Function Progress(ByVal mode As String, Optional ByVal done As Action(Of CQMSPInt.frmProgress) = Nothing) As KeyValuePair(Of Type, Action(Of Form))
-        Return UI.OnForm(Of CQMSPInt.frmProgress)(
-            Sub(f)
-                CType(f.Controls.Find(mode, True)(0), RadioButton).Checked = True
-                f.btnStartStop.PerformClick()
-                Do While f.btnStartStop.Enabled
-                    Application.DoEvents()
-                    Threading.Thread.Sleep(10)
-                Loop
-                If done IsNot Nothing Then done(f)
-                f.btnClose.PerformClick()
-            End Sub)
-    End Function
 
     Private Shared Function Task(ByVal host As Host, ByVal id As String) As MSProject.Task
         Return host.Project.Tasks.Cast(Of MSProject.Task)().First(Function(t) t.GetField(MSProject.PjField.pjTaskText1) = id)

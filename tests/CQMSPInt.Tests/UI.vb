@@ -30,8 +30,9 @@ Public Class UI
     Private Sub mvarTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mvarTimer.Tick
         If mvarSteps.Count = 0 Then Exit Sub
         Dim f As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Visible)
-        ' A form whose act is still running (a dialog it opened is on top) is not handed on again.
-        If f Is Nothing OrElse mvarBusy.Contains(f) OrElse Not mvarSteps.Peek().Key.IsInstanceOfType(f) Then Exit Sub
+        ' A form whose act is still running (a dialog it opened is on top) is not handed on again,
+        ' nor one still disabled by a dialog that has just closed.
+        If f Is Nothing OrElse Not f.Enabled OrElse mvarBusy.Contains(f) OrElse Not mvarSteps.Peek().Key.IsInstanceOfType(f) Then Exit Sub
         Dim act As Action(Of Form) = mvarSteps.Dequeue().Value
         If f.GetType() Is MessageBoxForm Then Messages.Add(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
         mvarBusy.Add(f)
