@@ -7,14 +7,6 @@ Imports ClearQuestStandIn
 ''' After host.Link(), Text1 is Record ID, Text2 Record Type and Text3 to Text5 the Data columns.
 ''' </summary>
 Public Class ExportTests
-    ''' <summary>Clicks Export, answering its dialogs with these steps; gives the messages answered.</summary>
-    Private Shared Function Export(ByVal host As Host, ByVal ParamArray steps() As KeyValuePair(Of Type, Action(Of Form))) As List(Of String)
-        Using ui As New UI(steps)
-            host.Click("ClearQuestExport", ui)
-            Return ui.Messages
-        End Using
-    End Function
-
     Private Shared Function AddTask(ByVal host As Host, ByVal name As String, ByVal recordType As String) As Task
         Dim t As Task = host.Project.Tasks.Add(name)
         t.SetField(PjField.pjTaskText2, recordType)
@@ -38,7 +30,7 @@ Public Class ExportTests
             Dim t As Task = AddTask(host, "Write the guide", "Activity")
             t.SetField(PjField.pjTaskStart, "2024-04-01 08:00")
             t.Assignments.Add(, host.Project.Resources.Add("bob").ID)
-            Assert.Equal({I18N.ResString("strExportSave")}, Export(host, Host.Progress(), UI.Answer("Cancel")))
+            Assert.Equal({I18N.ResString("strExportSave")}, host.Click("ClearQuestExport", Host.Progress(), UI.Answer("Cancel")))
             Assert.Equal("Write the guide", Value(host, t, "Headline"))
             Assert.Equal("bob", Value(host, t, "Owner"))
             Assert.Equal("2024-04-01 08:00:00", Value(host, t, "am_planned_start_date"))
@@ -50,7 +42,7 @@ Public Class ExportTests
     Public Sub ExportChecksLinkedTasksAndCutsLongNames()
         Using host As New Host()
             host.Link()
-            Assert.Equal({I18N.ResStringFormatted("strExportNoTasksToExport")}, Export(host, UI.Answer("OK")))
+            Assert.Equal({I18N.ResStringFormatted("strExportNoTasksToExport")}, host.Click("ClearQuestExport", UI.Answer("OK")))
 
             Dim kept As Task = AddTask(host, "Plan", "Activity")
             kept.SetField(PjField.pjTaskText1, "SAMPL00000001")
@@ -59,7 +51,7 @@ Public Class ExportTests
             Dim longName As String = New String("x"c, 120) & "abcdefghij"
             Dim t As Task = AddTask(host, longName, "Activity")
             Dim log As String = ""
-            Export(host, Host.Progress("cbxVerbose", Sub(f) log = f.rtbLogVerbose.Text), UI.Answer("Cancel"))
+            host.Click("ClearQuestExport", Host.Progress("cbxVerbose", Sub(f) log = f.rtbLogVerbose.Text), UI.Answer("Cancel"))
             Assert.Equal("SAMPL00000001", kept.GetField(PjField.pjTaskText1))
             Assert.Contains(I18N.ResStringFormatted("strExportTaskAlreadyLinked", "Plan", "SAMPL00000001"), log)
             Assert.Equal("", gone.GetField(PjField.pjTaskText1) & gone.GetField(PjField.pjTaskText2))
@@ -76,14 +68,14 @@ Public Class ExportTests
             Dim a As Task = AddTask(host, "Release notes", "Deliverable")
             Dim b As Task = AddTask(host, "Press kit", "Deliverable")
             Dim before As Integer = Records(host)
-            Assert.Equal({I18N.ResStringFormatted("strEntityHasRequiredFields", "Deliverable")}, Export(host, Host.Progress(), UI.Answer("No")))
+            Assert.Equal({I18N.ResStringFormatted("strEntityHasRequiredFields", "Deliverable")}, host.Click("ClearQuestExport", Host.Progress(), UI.Answer("No")))
             Assert.Equal("", a.GetField(PjField.pjTaskText1) & b.GetField(PjField.pjTaskText1) & a.GetField(PjField.pjTaskText3))
             Assert.Equal(before, Records(host))
 
             ' Yes opens the record form: the first is submitted (its owner taken away there), the
             ' second cancelled.
             a.Assignments.Add(, host.Project.Resources.Add("bob").ID)
-            Export(host, Host.Progress(), UI.Answer("Yes"),
+            host.Click("ClearQuestExport", Host.Progress(), UI.Answer("Yes"),
                    UI.OnForm(Of frmCQRecordForm)(Sub(f)
                                                      f.Controls("Priority").Text = "1-High"
                                                      f.Controls("Owner").Text = ""
@@ -104,7 +96,7 @@ Public Class ExportTests
             host.Link()
             Dim t As Task = AddTask(host, "Write the guide", "Activity")
             t.Assignments.Add(, host.Project.Resources.Add("carol").ID)
-            Export(host, Host.Progress(),
+            host.Click("ClearQuestExport", Host.Progress(),
                    UI.OnForm(Of CQMSPInt.frmSelectUser)(Sub(f)
                                                            f.lbxUsers.SelectedItem = "alice"
                                                            f.btnMapUser.PerformClick()

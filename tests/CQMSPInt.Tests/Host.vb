@@ -30,6 +30,14 @@ Public Class Host
         Assert.Equal(0, ui.Pending)
     End Sub
 
+    ''' <summary>Clicks that button, answering its dialogs with these steps; gives the messages answered.</summary>
+    Public Function Click(ByVal tag As String, ByVal ParamArray steps() As KeyValuePair(Of Type, Action(Of Form))) As List(Of String)
+        Using ui As New UI(steps)
+            Click(tag, ui)
+            Return ui.Messages
+        End Using
+    End Function
+
     ''' <summary>
     ''' Admin > Link, choosing the first five Text columns: Text1 becomes Record ID, Text2 Record
     ''' Type, Text3 to Text5 the Data columns.

@@ -6,16 +6,8 @@ Imports ClearQuestStandIn
 ''' After host.Link(), Text1 is Record ID, Text2 Record Type and Text3 to Text5 the Data columns.
 ''' </summary>
 Public Class ImportTests
-    ''' <summary>Clicks Import, answering its dialogs with these steps; gives the messages answered.</summary>
-    Private Shared Function Import(ByVal host As Host, ByVal ParamArray steps() As KeyValuePair(Of Type, Action(Of Form))) As List(Of String)
-        Using ui As New UI(steps)
-            host.Click("ClearQuestImport", ui)
-            Return ui.Messages
-        End Using
-    End Function
-
     ''' <summary>Ticks the browser's records with these IDs and clicks OK.</summary>
-    Private Shared Function Tick(ByVal ParamArray ids() As String) As KeyValuePair(Of Type, Action(Of Form))
+    Friend Shared Function Tick(ByVal ParamArray ids() As String) As KeyValuePair(Of Type, Action(Of Form))
         Return UI.OnForm(Of frmCQBrowser)(Sub(f)
                                               For i As Integer = 0 To f.lstRecords.Items.Count - 1
                                                   If ids.Contains(Split(f.lstRecords.Items(i), " ")(0)) Then f.lstRecords.SetItemChecked(i, True)
@@ -32,7 +24,7 @@ Public Class ImportTests
     Public Sub ImportMakesTasksOfTheTickedRecordsOnce()
         Using host As New Host()
             host.Link()
-            Import(host, Tick("SAMPL00000001", "SAMPL00000003"), Host.Progress())
+            host.Click("ClearQuestImport", Tick("SAMPL00000001", "SAMPL00000003"), Host.Progress())
             Assert.Equal(2, host.Project.Tasks.Count)
             Dim t As Task = TaskOf(host, "SAMPL00000001")
             Assert.Equal(1, t.OutlineLevel)
@@ -49,7 +41,7 @@ Public Class ImportTests
             Assert.Equal(1, host.Project.Resources.Count)
 
             ' The same record again adds no second task.
-            Import(host, Tick("SAMPL00000001"), Host.Progress())
+            host.Click("ClearQuestImport", Tick("SAMPL00000001"), Host.Progress())
             Assert.Equal(2, host.Project.Tasks.Count)
         End Using
     End Sub
@@ -59,13 +51,13 @@ Public Class ImportTests
         Using host As New Host()
             host.Link()
             ' Cancelling the browser does nothing; an empty choice says so.
-            Import(host, UI.OnForm(Of frmCQBrowser)(Sub(f) f.btnCancel.PerformClick()))
-            Assert.Equal({I18N.ResString("strNoRecordsSelected")}, Import(host, Tick(), UI.Answer("OK")))
+            host.Click("ClearQuestImport", UI.OnForm(Of frmCQBrowser)(Sub(f) f.btnCancel.PerformClick()))
+            Assert.Equal({I18N.ResString("strNoRecordsSelected")}, host.Click("ClearQuestImport", Tick(), UI.Answer("OK")))
             Assert.Equal(0, host.Project.Tasks.Count)
 
             ' An owner with no resource of that name, the pool not empty: frmSelectResource.
             host.Project.Resources.Add("Robert")
-            Import(host, Tick("SAMPL00000002"), Host.Progress(),
+            host.Click("ClearQuestImport", Tick("SAMPL00000002"), Host.Progress(),
                    UI.OnForm(Of CQMSPInt.frmSelectResource)(Sub(f)
                                                                f.lbxResources.SelectedItem = "Robert"
                                                                f.btnMapResource.PerformClick()
@@ -76,7 +68,7 @@ Public Class ImportTests
             ' With parent/child linking on, a record lands under its parent's task.
             host.Project.CustomDocumentProperties.Item("ClearQuestIntegrationData:ParentChildMapping").Delete()
             host.Project.CustomDocumentProperties.Add("ClearQuestIntegrationData:ParentChildMapping", False, Office.MsoDocProperties.msoPropertyTypeString, "am_parent,1")
-            Import(host, Tick("SAMPL00000001", "SAMPL00000003"), Host.Progress(),
+            host.Click("ClearQuestImport", Tick("SAMPL00000001", "SAMPL00000003"), Host.Progress(),
                    UI.OnForm(Of CQMSPInt.frmSelectResource)(Sub(f) f.btnCreateResource.PerformClick()))
             Assert.Equal("SAMPL00000001", TaskOf(host, "SAMPL00000003").OutlineParent.GetField(PjField.pjTaskText1))
             Assert.Equal(3, host.Project.Tasks.Count)

@@ -191,15 +191,7 @@ Public Class SyncTests
 
     ''' <summary>Import through the add-in's own Import button, ticking the records named.</summary>
     Private Shared Sub Import(ByVal host As Host, ByVal ParamArray ids() As String)
-        Using ui As New UI(UI.OnForm(Of ClearQuestStandIn.frmCQBrowser)(
-                               Sub(f)
-                                   For i As Integer = 0 To f.lstRecords.Items.Count - 1
-                                       If ids.Any(Function(id) f.lstRecords.Items(i).ToString().StartsWith(id)) Then f.lstRecords.SetItemChecked(i, True)
-                                   Next
-                                   f.btnOK.PerformClick()
-                               End Sub), Host.Progress("rbtnBoth"))
-            host.Click("ClearQuestImport", ui)
-        End Using
+        host.Click("ClearQuestImport", ImportTests.Tick(ids), Host.Progress())
     End Sub
 
     Private Shared Function Task(ByVal host As Host, ByVal id As String) As MSProject.Task
