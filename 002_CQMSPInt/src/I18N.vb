@@ -81,7 +81,7 @@ H1:
             new_pos = new_pos + 1
             ' check for integer following
             repsym = Mid(fstr, CInt(new_pos), 1)
-            If IsInteger(Asc(repsym)) Then
+            If repsym <> "" AndAlso IsInteger(Asc(repsym)) Then
                 Dim ins_num As Integer
                 ins_num = CInt(ConsumeInteger(fstr, new_pos))
                 ' Indexes of 0 or above count insert nothing, so %0 drops out of the output.
@@ -89,7 +89,7 @@ H1:
                     out_str = out_str & CType(inserts(ins_num - 1), String)
                 End If
                 ConsumeFormatSpec(fstr, new_pos)
-                pos = new_pos + 1
+                pos = new_pos
             Else
                 ' %n or %N becomes CrLf; any other character after % is kept and the % itself is
                 ' dropped.
@@ -110,7 +110,7 @@ H1:
         Return 48 <= code And code < 58
     End Function
 
-    Private Function ConsumeInteger(ByVal formatStr As String, ByVal pos As Long) As Long
+    Private Function ConsumeInteger(ByVal formatStr As String, ByRef pos As Long) As Long
         Dim rep_str As String
         Dim rep_code As Integer
         Dim ins_num As Integer
@@ -131,7 +131,7 @@ H1:
         Return ins_num
     End Function
 
-    Private Sub ConsumeFormatSpec(ByVal formatStr As String, ByVal pos As Long)
+    Private Sub ConsumeFormatSpec(ByVal formatStr As String, ByRef pos As Long)
         Dim rep_str As String
 
         rep_str = Mid(formatStr, CInt(pos), 1)
