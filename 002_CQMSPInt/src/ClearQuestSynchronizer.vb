@@ -50,6 +50,7 @@ Public Class ClearQuestSynchronizer
         frm.rbtnCQOnly.Visible = True
         frm.rbtnMSPOnly.Visible = True
         frm.ShowDialog()
+        frm.Dispose()
     End Function
 
     Public Function OnStart(ByVal frm As frmProgress)
@@ -104,8 +105,8 @@ Public Class ClearQuestSynchronizer
             If c1 <> 1 Then
                 frm.LogMessage(ResStringFormatted("errNotsyncronize", tp.CQEntityID), False)
             Else
-                ' Any error from here jumps to Failed, which skips the rest of this task and
-                ' continues with the next one.
+                ' Any error from here jumps to Failed, which releases the record, skips the rest of
+                ' this task and continues with the next one.
                 On Error GoTo Failed  'For this instance of the task
 
                 tp.Entity = mvarProjectProxy.Session.GetEntity(tp.CQEntityDef, tp.CQEntityID)
@@ -134,6 +135,8 @@ Public Class ClearQuestSynchronizer
                 End If
             End If
 Failed:
+            If Err.Number <> 0 Then tp.RevertEntity()
+            On Error GoTo -1
         Next
         ' This runs after the loop even when the user cancelled, so already synchronized tasks
         ' still get their hierarchy applied.

@@ -151,8 +151,12 @@ Partial Public Class frmProgress
 
       ' OnStart runs on the UI thread, so the rest of this handler waits until it returns. Until
       ' then mvarStarted stays True and a click on Start/Stop calls OnStop instead of starting
-      ' again.
-      mvarActor.OnStart(Me)
+      ' again. An error that escapes it is logged, and the controls are reset all the same.
+      Try
+        mvarActor.OnStart(Me)
+      Catch
+        LogMessage(I18N.ResStringFormatted("errGeneral", Err.Number, Err.Description) & vbCrLf)
+      End Try
 
       'Reset the various controls.
       mvarStarted = False

@@ -128,6 +128,36 @@ Public Class SyncTests
     End Sub
 
     <Fact>
+    Public Sub ATaskThatFailsIsSkippedAndTheRunGoesOn()
+        Using host As New Host()
+            host.Link()
+            Dim p As New CQMSPInt.ProjectProxy(host.Project)
+            p.CQParentReferenceField = "am_parent"
+            p.ParentChildMappingEnabled = True
+            p.WriteParentChildMappings()
+            Dim data As String = IO.File.ReadAllText(host.DataFile)
+            IO.File.WriteAllText(host.DataFile, data.Replace("</database>", "<record type=""Activity"" dbid=""5"" id=""SAMPL00000005""><value field=""Headline"">Test the installer</value><value field=""am_parent"">SAMPL00000001</value></record></database>"))
+            Import(host, "SAMPL00000001", "SAMPL00000002", "SAMPL00000003", "SAMPL00000005")
+            ' The parent record is deleted and both children cleared of it: reading the parent fails
+            ' for each child.
+            Dim doc As New XmlDocument
+            doc.Load(host.DataFile)
+            For Each x As XmlNode In doc.SelectNodes("//record[@id='SAMPL00000001'] | //value[@field='am_parent']")
+                x.ParentNode.RemoveChild(x)
+            Next
+            doc.Save(host.DataFile)
+            SetValue(host, "SAMPL00000003", "Headline", "Final notes")
+
+            Dim cursor As Cursor = Nothing
+            Using ui As New UI(Host.Progress("rbtnBoth", Sub(f) cursor = f.Cursor))
+                host.Click("ClearQuestSynchronize", ui)
+            End Using
+            Assert.Equal(Cursors.Default, cursor)
+            Assert.Equal("Final notes", Task(host, "SAMPL00000003").Name)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OwnerFollowsTheSameRulesThroughSelectUserAndSelectResource()
         Using host As New Host()
             host.Link()
