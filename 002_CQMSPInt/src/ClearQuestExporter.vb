@@ -47,6 +47,7 @@ Public Class ClearQuestExporter
 			frm.rbtnCQOnly.Visible = False
 			frm.rbtnMSPOnly.Visible = False
 			frm.ShowDialog()
+			frm.Dispose()
 		End If
 	End Function
 
@@ -70,6 +71,7 @@ Public Class ClearQuestExporter
 		frm.Cursor = System.Windows.Forms.Cursors.WaitCursor
 		frm.progress.Minimum = 0
 		frm.progress.Maximum = mvarTasksToExport.Count
+		On Error GoTo LinkUpdateErrorHandler
 		For idx = 1 To mvarTasksToExport.Count
 			' DoEvents lets a Stop click set mvarCancel. Cancel is checked only between tasks, so
 			' the current task always finishes.
@@ -89,8 +91,8 @@ Public Class ClearQuestExporter
 				On Error Resume Next      'make sure the entity is there, to verify link still valid
 				ent = Nothing
 				ent = session.GetEntity(TP.CQEntityDef, TP.CQEntityID)
-				' From here on, any error jumps to the handler, which logs it and ends the whole
-				' run without saving.
+				' From here on, any error jumps to the handler again, which logs it and ends the
+				' whole run, saving the records already committed.
 				On Error GoTo LinkUpdateErrorHandler
 				If Not (ent Is Nothing) Then
 					ent.Reload()
@@ -123,6 +125,7 @@ Public Class ClearQuestExporter
 
 		' The project is saved only when at least one new record was committed, so cleared broken
 		' links alone are not saved.
+saveexported:
 		If atleastoneexported Then
 			mvarProjectProxy.Save("strSave", "strExportSave")
 		End If
@@ -134,7 +137,7 @@ LinkUpdateErrorHandler:
 		On Error Resume Next
 		frm.LogMessage(I18N.ResStringFormatted("errExportError", Err.Number, Err.Description), False)
 		Err.Clear()
-		GoTo wrapup
+		GoTo saveexported
 
 	End Function
 
