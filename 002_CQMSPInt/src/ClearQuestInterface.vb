@@ -195,7 +195,9 @@ Module ClearQuestInterface
 		If proxy.Connected Then
 			session = proxy.Session
 			entdefs = GetValidEntityDefNames(session, updatedcount, success)
-			If success Then
+			If success And updatedcount < 1 Then
+				MsgBox(I18N.ResString("errNoValidRecordTypes"), MsgBoxStyle.Critical, I18N.ResString("strAppName"))
+			ElseIf success Then
 				updatedcount = UpdateRecordTypeList(proxy, entdefs)
 				MsgBox(I18N.ResString("strUpdatedRecordTypes"), MsgBoxStyle.Exclamation, I18N.ResString("strAppName"))
 			Else

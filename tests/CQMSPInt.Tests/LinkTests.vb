@@ -90,6 +90,11 @@ Public Class LinkTests
             Assert.Equal("Activity Deliverable Milestone ", Prop(host, "CQRecordTypes"))
             Assert.Contains("Milestone.Headline=188743694,1,1", Mappings(host))
             Assert.DoesNotContain(Mappings(host), Function(m) m.StartsWith("Activity.am_actual_duration="))
+
+            ' No record type of the package left: said so, and the list is kept.
+            IO.File.WriteAllText(host.DataFile, data.Replace("package=""AMWorkActivitySchedule""", "package=""Resolution"""))
+            Assert.Equal({ResString("errNoValidRecordTypes")}, host.Click("ClearQuestUpdate", UI.Answer("OK")))
+            Assert.Equal({"Activity", "Deliverable", "Milestone"}, ValueList(host, pjTaskText2))
         End Using
     End Sub
 
