@@ -62,6 +62,7 @@ Public Class ClearQuestImporter
 		frm.rbtnCQOnly.Visible = False
 		frm.rbtnMSPOnly.Visible = False
 		frm.ShowDialog()
+		frm.Dispose()
 	End Sub
 
 	''' <summary>
