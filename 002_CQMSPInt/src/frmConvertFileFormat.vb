@@ -153,11 +153,13 @@ Public Class frmConvertFileFormat
         If (formula <> "") Then Exit Sub
 
 L0:
+        On Error GoTo -1
         On Error GoTo L1
         formula = mvarApp.CustomFieldValueListGetItem(id, MSProject.PjValueListItem.pjValueListValue, 1)
         If formula <> "" Then Exit Sub
 
 L1:
+        On Error GoTo -1
         On Error GoTo L2
         ' An error while scanning tasks jumps to L2, so the column is listed as available.
         Dim proj As MSProject.Project = mvarApp.ActiveProject

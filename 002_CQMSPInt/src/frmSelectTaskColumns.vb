@@ -129,6 +129,7 @@ Public Class frmSelectTaskColumns
                 Exit Sub
             End If
 ErrorGettingFormula:
+            On Error GoTo -1
 
             On Error GoTo ErrorGettingValue
             customFormula = mvarApp.CustomFieldValueListGetItem(id, MSProject.PjValueListItem.pjValueListValue, 1)
@@ -136,6 +137,7 @@ ErrorGettingFormula:
                 Exit Sub
             End If
 ErrorGettingValue:
+            On Error GoTo -1
 
             ' If scanning the tasks fails, control lands on SkipField, which still lists the
             ' column as available.
