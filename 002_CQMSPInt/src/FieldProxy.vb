@@ -259,14 +259,13 @@ NOTADATE:
             Dim MSPDate As Date = CDate(mvarCQFieldValue)
             ' Convert the date into a CQ format date
             On Error GoTo FINALERROR
-            ' From here tmpCQFieldValue holds the CQ date in CQ layout, and this is the text the
-            ' IMPORTDONE log line reports.
-            tmpCQFieldValue = Format(MSPDate, "yyyy-MM-dd HH:mm:ss")
+            ' tmpCQFieldValue keeps the old Project value, which the IMPORTDONE log line reports.
+            Dim CQDateString As String = Format(MSPDate, "yyyy-MM-dd HH:mm:ss")
 
             ' Do the two external values compare?  Always do string comparison,
             ' otherwise round-tripping of dates gets mangled due to timezone
             ' convertions for the (used to be) dialog field.
-            If tmpCQFieldValue = MSPValue Then
+            If CQDateString = MSPValue Then
                 ' The value of the CQ field is already in MSP, don't bother resetting, etc.
                 GoTo IMPORTNOCHANGE
             End If
@@ -278,12 +277,12 @@ NOTADATE:
 
             On Error GoTo IMPORTERROR1
 
-            ' Project receives the date in General Date layout, while the baseline CRC below is
-            ' taken from the CQ string as stored.
+            ' Project receives the date in General Date layout, and the baseline CRC below is
+            ' taken from that same layout, as CQChecksum and MSPChecksum take theirs.
             MSPValue = CQValueAsMSPString
 
             ' Do the CRC from the CQFieldValue string and save it off in a public structure
-            mvarChecksum = CRC.GenCrc32(mvarCQFieldValue)
+            mvarChecksum = CRC.GenCrc32(CQValueAsMSPString)
             GoTo IMPORTDONE
 
         End If
@@ -310,6 +309,8 @@ IMPORTERROR1:
                 frm.LogMessage(I18N.ResStringFormatted("errUnableToSetField", mvarProjectProxy.GetFieldName(mvarMSPFieldID), mvarTaskProxy.CQEntityID), True)
                 Err.Clear()
             End If
+        Else
+            frm.LogMessage(I18N.ResStringFormatted("errUnableToSetField", mvarProjectProxy.GetFieldName(mvarMSPFieldID), mvarTaskProxy.CQEntityID), True)
         End If
         Return Nothing
 
@@ -382,6 +383,7 @@ DATECONVERSIONERROR:
 ' The comparison below is on the converted text, so a CQ date stored in another layout counts as a
 ' change and is overwritten.
 DATECONVERTED:
+        On Error GoTo 0
         ' Check if we are dealing with a custom name
         CustomFieldName = Me.ProjectProxy.Project.Application.CustomFieldGetName(MSPFieldID)
         If CustomFieldName = "" Then
@@ -419,15 +421,16 @@ DATECONVERTED:
         If BothChanged() Then
             If Precedence = 0 Then
                 ' One modal dialog is shown for each conflicting field.
-                Dim CRForm As New frmConflictResolution(Me)
-                CRForm.ShowDialog()
-                If CRForm.rbtnCQ.Checked Then
-                    PullFromCQ(frm)
-                ElseIf CRForm.rbtnMSP.Checked Then
-                    PushToCQ(frm)
-                Else
-                    Return False
-                End If
+                Using CRForm As New frmConflictResolution(Me)
+                    CRForm.ShowDialog()
+                    If CRForm.rbtnCQ.Checked Then
+                        PullFromCQ(frm)
+                    ElseIf CRForm.rbtnMSP.Checked Then
+                        PushToCQ(frm)
+                    Else
+                        Return False
+                    End If
+                End Using
             ElseIf Precedence = 1 Then
                 PullFromCQ(frm)
             ElseIf Precedence = 2 Then
