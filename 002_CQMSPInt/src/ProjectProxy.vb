@@ -468,6 +468,7 @@ err:
                 End If
 
 nextentry:
+                On Error GoTo -1
                 start = nextspace + 1
             Loop
         End If
@@ -1060,6 +1061,7 @@ err:
 
 err:
         MsgBox(Err.Description)
+        If Not dummy Is Nothing Then dummy.Revert()
         Return Nothing
     End Function
 
@@ -1674,7 +1676,7 @@ nov:
         Dim t As MSProject.Task
         Dim val As String
         For Each t In p.Tasks
-            val = t.GetField(id)
+            If Not t Is Nothing Then val = t.GetField(id)
             If val <> "" Then Return True
         Next
 nov2:
@@ -1792,7 +1794,7 @@ noset:
 
         ' Returns the first task whose entity-ID field equals id, or Nothing when none does.
         For Each t In Project.Tasks
-            If t.GetField(mvarTaskCQEntityIDField) = id Then
+            If Not t Is Nothing AndAlso t.GetField(mvarTaskCQEntityIDField) = id Then
                 Return t
             End If
         Next
@@ -2970,7 +2972,15 @@ doneerr:
 
                 line = line + 1
             Loop
+            line = line - 1
         End If
+        ' Pieces left from a longer list are deleted, so reading stops at the last one written.
+        On Error GoTo nomorelines
+        Do  ' Until an error occurs
+            mvarProject.CustomDocumentProperties(PROJ_CQ_RECORD_TYPES & line).Delete()
+            line = line + 1
+        Loop
+nomorelines:
 
 
     End Function
