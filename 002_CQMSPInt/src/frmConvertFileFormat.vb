@@ -166,7 +166,7 @@ L1:
         Dim tsk As MSProject.Task
 
         For Each tsk In proj.Tasks
-            formula = tsk.GetField(id)
+            If Not tsk Is Nothing Then formula = tsk.GetField(id)
             If (formula <> "") Then Exit Sub
         Next
 
