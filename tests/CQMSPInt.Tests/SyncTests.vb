@@ -130,11 +130,7 @@ Public Class SyncTests
     <Fact>
     Public Sub ATaskThatFailsIsSkippedAndTheRunGoesOn()
         Using host As New Host()
-            host.Link()
-            Dim p As New CQMSPInt.ProjectProxy(host.Project)
-            p.CQParentReferenceField = "am_parent"
-            p.ParentChildMappingEnabled = True
-            p.WriteParentChildMappings()
+            LinkWithParentChild(host)
             Dim data As String = IO.File.ReadAllText(host.DataFile)
             IO.File.WriteAllText(host.DataFile, data.Replace("</database>", "<record type=""Activity"" dbid=""5"" id=""SAMPL00000005""><value field=""Headline"">Test the installer</value><value field=""am_parent"">SAMPL00000001</value></record></database>"))
             Import(host, "SAMPL00000001", "SAMPL00000002", "SAMPL00000003", "SAMPL00000005")
@@ -194,11 +190,7 @@ Public Class SyncTests
     <Fact>
     Public Sub ParentReferenceFollowsAndTheOutlineIsRearranged()
         Using host As New Host()
-            host.Link()
-            Dim p As New CQMSPInt.ProjectProxy(host.Project)
-            p.CQParentReferenceField = "am_parent"
-            p.ParentChildMappingEnabled = True
-            p.WriteParentChildMappings()
+            LinkWithParentChild(host)
             Import(host, "SAMPL00000001", "SAMPL00000002")
             Assert.Equal(2, Task(host, "SAMPL00000002").OutlineLevel)
 
@@ -217,6 +209,15 @@ Public Class SyncTests
             End Using
             Assert.Equal("SAMPL00000001", Value(host, "SAMPL00000002", "am_parent"))
         End Using
+    End Sub
+
+    ''' <summary>Links the project and turns parent/child linking on through am_parent.</summary>
+    Private Shared Sub LinkWithParentChild(ByVal host As Host)
+        host.Link()
+        Dim p As New CQMSPInt.ProjectProxy(host.Project)
+        p.CQParentReferenceField = "am_parent"
+        p.ParentChildMappingEnabled = True
+        p.WriteParentChildMappings()
     End Sub
 
     ''' <summary>Import through the add-in's own Import button, ticking the records named.</summary>
