@@ -557,15 +557,21 @@ nextentry:
             line = line - 1
         End If
         'Finally delete all subsequent lines, if any
+        DeleteCustomProperties(PROJ_TASK_FIELD_MAPPING, line)
+
+    End Function
+
+    ' Deletes the continuation properties propname & line, propname & line + 1, and so on, up to the
+    ' first one that does not exist.
+    Private Function DeleteCustomProperties(ByVal propname As String, ByVal line As Integer)
         On Error GoTo nomorelines
         Dim props As Object
         props = mvarProject.CustomDocumentProperties
         Do  ' Until an error occurs
-            props(PROJ_TASK_FIELD_MAPPING & line).Delete()
+            props(propname & line).Delete()
             line = line + 1
         Loop
 nomorelines:
-
     End Function
 
 
@@ -2975,12 +2981,7 @@ doneerr:
             line = line - 1
         End If
         ' Pieces left from a longer list are deleted, so reading stops at the last one written.
-        On Error GoTo nomorelines
-        Do  ' Until an error occurs
-            mvarProject.CustomDocumentProperties(PROJ_CQ_RECORD_TYPES & line).Delete()
-            line = line + 1
-        Loop
-nomorelines:
+        DeleteCustomProperties(PROJ_CQ_RECORD_TYPES, line)
 
 
     End Function
