@@ -58,7 +58,7 @@ Public Class ClearQuestExporter
 	Public Function OnStart(ByVal frm As frmProgress)
 		Dim ent As ClearQuestOleServer.OAdEntity
 		Dim idx As Integer
-		Dim wascancel As System.Windows.Forms.Cursor
+		Dim oldcursor As System.Windows.Forms.Cursor
 		Dim session As ClearQuestOleServer.Session
 		Dim atleastoneexported As Boolean
 
@@ -67,7 +67,7 @@ Public Class ClearQuestExporter
 		session = mvarProjectProxy.Session
 		atleastoneexported = False
 		mvarCancel = False
-		wascancel = frm.Cursor
+		oldcursor = frm.Cursor
 		frm.Cursor = System.Windows.Forms.Cursors.WaitCursor
 		frm.progress.Minimum = 0
 		frm.progress.Maximum = mvarTasksToExport.Count
@@ -131,7 +131,7 @@ saveexported:
 		End If
 wrapup:
 		' Reached on both the normal and the error path, so the cursor is always restored.
-		frm.Cursor = wascancel
+		frm.Cursor = oldcursor
 		Exit Function
 LinkUpdateErrorHandler:
 		On Error Resume Next

@@ -71,12 +71,12 @@ Public Class ClearQuestImporter
 	''' </summary>
 	Public Function OnStart(ByVal frm As frmProgress)
 		Dim idx As Integer
-		Dim wascancel As System.Windows.Forms.Cursor
+		Dim oldcursor As System.Windows.Forms.Cursor
 		Dim sel As Object
 		Dim TP As TaskProxy
 
 		mvarCancel = False
-		wascancel = frm.Cursor
+		oldcursor = frm.Cursor
 		frm.Cursor = System.Windows.Forms.Cursors.WaitCursor
 		frm.progress.Minimum = 0
 		frm.progress.Maximum = mvarSelectedEntities.Count
@@ -98,7 +98,7 @@ Public Class ClearQuestImporter
 		Next
 
 		mvarProjectProxy.ApplyParentChildRelationships()
-		frm.Cursor = wascancel
+		frm.Cursor = oldcursor
 	End Function
 
 	Public Function OnStop(ByVal frm As frmProgress)

@@ -10,7 +10,7 @@ Module ClearQuestInterface
 
 	' Our interface with ClearQuest:
 
-	Public cqint_session As CCINTSVRLib.CQApplication
+	Public cqint_app As CCINTSVRLib.CQApplication
 
 	' ClearQuest Field Types
 	' ----------------------
@@ -26,38 +26,38 @@ Module ClearQuestInterface
 
 	''' <summary>
 	''' An already running ClearQuest is reused before a new one is launched. The result is cached
-	''' in cqint_session, so later calls return the same object. If both attempts fail, the user is
+	''' in cqint_app, so later calls return the same object. If both attempts fail, the user is
 	''' told and Nothing is returned.
 	''' </summary>
 	Public Function ConnectToClearQuestServer() As CCINTSVRLib.CQApplication
-		If cqint_session Is Nothing Then
-			' Errors from GetObject and from creating the object leave cqint_session as Nothing
+		If cqint_app Is Nothing Then
+			' Errors from GetObject and from creating the object leave cqint_app as Nothing
 			' instead of raising, which the checks below rely on.
 			On Error Resume Next
-			cqint_session = CType(GetObject(, "ClearQuest.Application2"), CCINTSVRLib.CQApplication)
-			If cqint_session Is Nothing Then
+			cqint_app = CType(GetObject(, "ClearQuest.Application2"), CCINTSVRLib.CQApplication)
+			If cqint_app Is Nothing Then
 				' Now try launching the application:
-				cqint_session = New CCINTSVRLib.CQApplicationClass
-				If cqint_session Is Nothing Then
+				cqint_app = New CCINTSVRLib.CQApplicationClass
+				If cqint_app Is Nothing Then
 					MsgBox(I18N.ResString("errUnableToConnect"), MsgBoxStyle.Critical, I18N.ResString("strAppName"))
 				End If
 			End If
 			On Error GoTo 0
 		End If
-		ConnectToClearQuestServer = cqint_session
+		ConnectToClearQuestServer = cqint_app
 	End Function
 
 	''' <summary>
-	''' Every open session is logged off, with errors ignored. cqint_session is cleared even if a
+	''' Every open session is logged off, with errors ignored. cqint_app is cleared even if a
 	''' logoff fails, so the next connect starts from scratch.
 	''' </summary>
 	Public Function DisconnectFromClearQuestServer()
 		Dim oSession As CCINTSVRLib.CQSession
 		On Error Resume Next
-		If Not cqint_session Is Nothing Then
+		If Not cqint_app Is Nothing Then
 
-			If cqint_session.Sessions.Count > 0 Then
-				For Each oSession In cqint_session.Sessions
+			If cqint_app.Sessions.Count > 0 Then
+				For Each oSession In cqint_app.Sessions
 					On Error Resume Next
 					oSession.Logoff()
 					On Error GoTo 0
@@ -65,14 +65,14 @@ Module ClearQuestInterface
 			End If
 
 		End If
-		cqint_session = Nothing
+		cqint_app = Nothing
 	End Function
 
 	Function LinkToClearQuest(ByVal lateBoundApp As Object, ByVal proxy As ProjectProxy)
 		Dim entdefcount As Integer
 		Dim success As Boolean
 		Dim entdefs
-		Dim msproject As MSProject.Application
+		Dim mspApp As MSProject.Application
 		Dim fieldnames As frmSelectTaskColumns
 		Dim session As ClearQuestOleServer.Session
 		Dim updatedcount As Integer
@@ -110,65 +110,65 @@ Module ClearQuestInterface
 					fieldnames = New frmSelectTaskColumns(lateBoundApp)
 					fieldnames.ShowDialog()
 					If fieldnames.HasFields Then
-						msproject = lateBoundApp
+						mspApp = lateBoundApp
 						' Since they may have defined these fields already (but went CANCEL above)
 						' rename existing ones out of their way.
 						If fieldnames.taskCQID <> proxy.TaskCQEntityIDField Then
 							' A recorded field number of 0 means no field was assigned, so there
 							' is nothing to clear.
 							If proxy.TaskCQEntityIDField <> 0 Then
-								msproject.CustomFieldRename(proxy.TaskCQEntityIDField)
+								mspApp.CustomFieldRename(proxy.TaskCQEntityIDField)
 							End If
-							msproject.CustomFieldRename(fieldnames.taskCQID)
+							mspApp.CustomFieldRename(fieldnames.taskCQID)
 						End If
 						If fieldnames.taskCQData <> proxy.TaskCQDataField Then
 							If proxy.TaskCQDataField <> 0 Then
-								msproject.CustomFieldRename(proxy.TaskCQDataField)
+								mspApp.CustomFieldRename(proxy.TaskCQDataField)
 							End If
-							msproject.CustomFieldRename(fieldnames.taskCQData)
+							mspApp.CustomFieldRename(fieldnames.taskCQData)
 						End If
 						If fieldnames.taskCQData2 <> proxy.TaskCQDataField2 Then
 							If proxy.TaskCQDataField2 <> 0 Then
-								msproject.CustomFieldRename(proxy.TaskCQDataField2)
+								mspApp.CustomFieldRename(proxy.TaskCQDataField2)
 							End If
-							msproject.CustomFieldRename(fieldnames.taskCQData2)
+							mspApp.CustomFieldRename(fieldnames.taskCQData2)
 						End If
 						If fieldnames.taskCQData3 <> proxy.TaskCQDataField3 Then
 							If proxy.TaskCQDataField3 <> 0 Then
-								msproject.CustomFieldRename(proxy.TaskCQDataField3)
+								mspApp.CustomFieldRename(proxy.TaskCQDataField3)
 							End If
-							msproject.CustomFieldRename(fieldnames.taskCQData3)
+							mspApp.CustomFieldRename(fieldnames.taskCQData3)
 						End If
 						If fieldnames.taskCQType <> proxy.TaskCQEntityDefField Then
 							If proxy.TaskCQEntityDefField <> 0 Then
-								msproject.CustomFieldRename(proxy.TaskCQEntityDefField)
+								mspApp.CustomFieldRename(proxy.TaskCQEntityDefField)
 							End If
-							msproject.CustomFieldRename(fieldnames.taskCQType)
+							mspApp.CustomFieldRename(fieldnames.taskCQType)
 						End If
 
 						' ...and assign our text strings to the recently renamed fields.
 						If fieldnames.taskCQID <> proxy.TaskCQEntityIDField Then
-							msproject.CustomFieldRename(fieldnames.taskCQID, I18N.ResString("strRecordID"))
-							msproject.CustomFieldProperties(fieldnames.taskCQID, Global.MSProject.PjCustomFieldAttribute.pjFieldAttributeNone, CType(10, MSProject.PjSummaryCalc))
+							mspApp.CustomFieldRename(fieldnames.taskCQID, I18N.ResString("strRecordID"))
+							mspApp.CustomFieldProperties(fieldnames.taskCQID, MSProject.PjCustomFieldAttribute.pjFieldAttributeNone, CType(10, MSProject.PjSummaryCalc))
 						End If
 						If fieldnames.taskCQData <> proxy.TaskCQDataField Then
-							msproject.CustomFieldRename(fieldnames.taskCQData, I18N.ResString("strData"))
-							msproject.CustomFieldProperties(fieldnames.taskCQData, Global.MSProject.PjCustomFieldAttribute.pjFieldAttributeNone, CType(10, MSProject.PjSummaryCalc))
+							mspApp.CustomFieldRename(fieldnames.taskCQData, I18N.ResString("strData"))
+							mspApp.CustomFieldProperties(fieldnames.taskCQData, MSProject.PjCustomFieldAttribute.pjFieldAttributeNone, CType(10, MSProject.PjSummaryCalc))
 						End If
 						If fieldnames.taskCQData2 <> proxy.TaskCQDataField2 Then
-							msproject.CustomFieldRename(fieldnames.taskCQData2, I18N.ResString("strData2"))
-							msproject.CustomFieldProperties(fieldnames.taskCQData2, Global.MSProject.PjCustomFieldAttribute.pjFieldAttributeNone, CType(10, MSProject.PjSummaryCalc))
+							mspApp.CustomFieldRename(fieldnames.taskCQData2, I18N.ResString("strData2"))
+							mspApp.CustomFieldProperties(fieldnames.taskCQData2, MSProject.PjCustomFieldAttribute.pjFieldAttributeNone, CType(10, MSProject.PjSummaryCalc))
 						End If
 						If fieldnames.taskCQData3 <> proxy.TaskCQDataField3 Then
-							msproject.CustomFieldRename(fieldnames.taskCQData3, I18N.ResString("strData3"))
-							msproject.CustomFieldProperties(fieldnames.taskCQData3, Global.MSProject.PjCustomFieldAttribute.pjFieldAttributeNone, CType(10, MSProject.PjSummaryCalc))
+							mspApp.CustomFieldRename(fieldnames.taskCQData3, I18N.ResString("strData3"))
+							mspApp.CustomFieldProperties(fieldnames.taskCQData3, MSProject.PjCustomFieldAttribute.pjFieldAttributeNone, CType(10, MSProject.PjSummaryCalc))
 						End If
 						If fieldnames.taskCQType <> proxy.TaskCQEntityDefField Then
-							msproject.CustomFieldRename(fieldnames.taskCQType, I18N.ResString("strRecordType"))
+							mspApp.CustomFieldRename(fieldnames.taskCQType, I18N.ResString("strRecordType"))
 							If success Then
 								updatedcount = UpdateRecordTypeList(proxy, entdefs, fieldnames.taskCQType)
 							Else
-								msproject.CustomFieldProperties(fieldnames.taskCQType, Global.MSProject.PjCustomFieldAttribute.pjFieldAttributeNone, CType(10, MSProject.PjSummaryCalc))
+								mspApp.CustomFieldProperties(fieldnames.taskCQType, MSProject.PjCustomFieldAttribute.pjFieldAttributeNone, CType(10, MSProject.PjSummaryCalc))
 							End If
 						End If
 

@@ -25,46 +25,46 @@ Module ClearQuestMenu
         End If
 
         On Error Resume Next
-        Dim m As Office.CommandBar = Nothing
-        Dim c As Office.CommandBarPopup
-        Dim c1 As Office.CommandBarPopup
+        Dim toolsBar As Office.CommandBar = Nothing
+        Dim adminPopup As Office.CommandBarPopup
+        Dim cqPopup As Office.CommandBarPopup
 
         Dim progID As String
 
         ' The localized Tools bar name is tried first, with the English name as the fallback.
-        m = mvarApp.CommandBars(ResString("strToolsMenu"))
+        toolsBar = mvarApp.CommandBars(ResString("strToolsMenu"))
 
-        If m Is Nothing Then
-            m = mvarApp.CommandBars("Tools")
+        If toolsBar Is Nothing Then
+            toolsBar = mvarApp.CommandBars("Tools")
         End If
 
         ' Any existing popup tagged "ClearQuest" is deleted so that reconnecting does not stack
         ' duplicate menus.
-        c1 = m.FindControl(, , "ClearQuest")
-        If Not c1 Is Nothing Then
-            c1.Delete()
+        cqPopup = toolsBar.FindControl(, , "ClearQuest")
+        If Not cqPopup Is Nothing Then
+            cqPopup.Delete()
         End If
 
-        c1 = m.Controls.Add(Office.MsoControlType.msoControlPopup, , , , True)
-        c1.Caption = ResString("strClearQuestMenu")
-        c1.Tag = "ClearQuest"
+        cqPopup = toolsBar.Controls.Add(Office.MsoControlType.msoControlPopup, , , , True)
+        cqPopup.Caption = ResString("strClearQuestMenu")
+        cqPopup.Tag = "ClearQuest"
 
         ' An OnAction of the form "!<ProgId>" routes the button clicks to this add-in.
         progID = "!<" & AddInInst.ProgId & ">"
-        btnSynchronize = CreateMenuButton(c1, ResString("strSynchronizeMenu"), progID, "ClearQuestSynchronize")
-        btnExport = CreateMenuButton(c1, ResString("strExportMenu"), progID, "ClearQuestExport")
-        btnImport = CreateMenuButton(c1, ResString("strImportMenu"), progID, "ClearQuestImport")
+        btnSynchronize = CreateMenuButton(cqPopup, ResString("strSynchronizeMenu"), progID, "ClearQuestSynchronize")
+        btnExport = CreateMenuButton(cqPopup, ResString("strExportMenu"), progID, "ClearQuestExport")
+        btnImport = CreateMenuButton(cqPopup, ResString("strImportMenu"), progID, "ClearQuestImport")
 
         ' An admin submenu that is already inside the popup is reused instead of added again.
-        c = c1.CommandBar.FindControl(Office.MsoControlType.msoControlPopup, , "ClearQuestAdmin")
-        If c Is Nothing Then
-            c = c1.CommandBar.Controls.Add(Office.MsoControlType.msoControlPopup, , , , True)
-            c.Caption = ResString("strAdminMenu")
-            c.Tag = "ClearQuestAdmin"
+        adminPopup = cqPopup.CommandBar.FindControl(Office.MsoControlType.msoControlPopup, , "ClearQuestAdmin")
+        If adminPopup Is Nothing Then
+            adminPopup = cqPopup.CommandBar.Controls.Add(Office.MsoControlType.msoControlPopup, , , , True)
+            adminPopup.Caption = ResString("strAdminMenu")
+            adminPopup.Tag = "ClearQuestAdmin"
         End If
-        btnMapping = CreateMenuButton(c, ResString("strMappingMenu"), progID, "ClearQuestMapping")
-        btnUpdate = CreateMenuButton(c, ResString("strUpdateMenu"), progID, "ClearQuestUpdate")
-        btnLink = CreateMenuButton(c, ResString("strLinkMenu"), progID, "ClearQuestLink")
+        btnMapping = CreateMenuButton(adminPopup, ResString("strMappingMenu"), progID, "ClearQuestMapping")
+        btnUpdate = CreateMenuButton(adminPopup, ResString("strUpdateMenu"), progID, "ClearQuestUpdate")
+        btnLink = CreateMenuButton(adminPopup, ResString("strLinkMenu"), progID, "ClearQuestLink")
     End Function
 
     ''' <summary>
@@ -92,23 +92,23 @@ Module ClearQuestMenu
     End Function
 
     Private Function CreateMenuButton(ByVal parent As Office.CommandBarPopup, ByVal caption As String, ByVal action As String, ByVal tag As String) As Office.CommandBarButton
-        Dim i As Office.CommandBarControls
-        Dim j As Office.CommandBarButton
+        Dim found As Office.CommandBarControls
+        Dim button As Office.CommandBarButton
 
         ' The tag acts as the lookup key. A button already carrying this tag anywhere in the
         ' command bars is reused and relabelled instead of adding another.
-        i = mvarApp.CommandBars.FindControls(Office.MsoControlType.msoControlButton, , tag)
-        If i Is Nothing Then
-            j = parent.Controls.Add(Office.MsoControlType.msoControlButton, , , , True)
-        ElseIf i.Count = 0 Then
-            j = parent.Controls.Add(Office.MsoControlType.msoControlButton, , , , True)
+        found = mvarApp.CommandBars.FindControls(Office.MsoControlType.msoControlButton, , tag)
+        If found Is Nothing Then
+            button = parent.Controls.Add(Office.MsoControlType.msoControlButton, , , , True)
+        ElseIf found.Count = 0 Then
+            button = parent.Controls.Add(Office.MsoControlType.msoControlButton, , , , True)
         Else
-            j = i.Item(1)
+            button = found.Item(1)
         End If
-        j.Caption = caption
-        j.OnAction = action
-        j.Tag = tag
-        CreateMenuButton = j
+        button.Caption = caption
+        button.OnAction = action
+        button.Tag = tag
+        CreateMenuButton = button
     End Function
 
     Private Sub btnSynchronize_Click(ByVal ctrl As Office.CommandBarButton, ByRef CancelDefault As Boolean) Handles btnSynchronize.Click

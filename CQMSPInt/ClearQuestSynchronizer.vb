@@ -55,14 +55,14 @@ Public Class ClearQuestSynchronizer
 
     Public Function OnStart(ByVal frm As frmProgress)
         Dim index As Integer
-        Dim doIt As Boolean = True, c As Cursor
+        Dim doIt As Boolean = True, oldcursor As Cursor
 
         'Synchronize each linked task
         Dim t As MSProject.Task
         Dim tp As New TaskProxy
         Dim rs As Object
-        Dim e As Object
-        Dim returnVal As Object
+        Dim query As Object
+        Dim filternode As Object
         Dim Mode As Integer = 0
 
         ' The direction is locked while the run is in progress. Mode 0 means both directions, 1
@@ -72,7 +72,7 @@ Public Class ClearQuestSynchronizer
         frm.rbtnMSPOnly.Enabled = False
 
         mvarCancel = False
-        c = frm.Cursor
+        oldcursor = frm.Cursor
         frm.Cursor = Cursors.WaitCursor
 
         frm.progress.Minimum = 0
@@ -94,15 +94,15 @@ Public Class ClearQuestSynchronizer
             tp = New TaskProxy(t, mvarProjectProxy)
             ' The record is looked up by id first. Only a query that returns a row (MoveNext = 1)
             ' is synchronized, and a missing record is only logged.
-            e = mvarProjectProxy.Session.BuildQuery(tp.CQEntityDef)
-            e.BuildField("id")
-            returnVal = e.BuildFilterOperator(2)
-            returnVal.BuildFilter("id", 1, tp.CQEntityID)
-            rs = mvarProjectProxy.Session.BuildResultSet(e)
+            query = mvarProjectProxy.Session.BuildQuery(tp.CQEntityDef)
+            query.BuildField("id")
+            filternode = query.BuildFilterOperator(2)
+            filternode.BuildFilter("id", 1, tp.CQEntityID)
+            rs = mvarProjectProxy.Session.BuildResultSet(query)
             rs.Execute()
-            Dim c1 As Integer
-            c1 = rs.MoveNext()
-            If c1 <> 1 Then
+            Dim status As Integer
+            status = rs.MoveNext()
+            If status <> 1 Then
                 frm.LogMessage(ResStringFormatted("errNotsyncronize", tp.CQEntityID), False)
             Else
                 ' Any error from here jumps to Failed, which releases the record, skips the rest of
@@ -141,7 +141,7 @@ Failed:
         ' This runs after the loop even when the user cancelled, so already synchronized tasks
         ' still get their hierarchy applied.
         mvarProjectProxy.ApplyParentChildRelationships()
-        frm.Cursor = c
+        frm.Cursor = oldcursor
     End Function
 
     Public Function OnStop(ByVal frm As frmProgress)

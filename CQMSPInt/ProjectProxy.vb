@@ -29,7 +29,7 @@ Public Class ProjectProxy
     ''' MSP field ids in display order, each id once regardless of record type.
     ''' </summary>
     Private mvarTaskFieldMappingSequence As New ArrayList
-    Private mvarTaskFieldMappingSequence1 As New ArrayList
+    Private mvarDefaultFieldSequence As New ArrayList
     Private mvarCQParentReferenceField As String
     Private mvarParentChildMappingEnabled As Boolean
 
@@ -200,9 +200,9 @@ Public Class ProjectProxy
             Return mvarTaskFieldMappingSequence
         End Get
     End Property
-    Public ReadOnly Property TaskFieldMappingSequence1() As ArrayList
+    Public ReadOnly Property DefaultFieldSequence() As ArrayList
         Get
-            Return mvarTaskFieldMappingSequence1
+            Return mvarDefaultFieldSequence
         End Get
     End Property
 
@@ -453,8 +453,8 @@ err:
                 Dim mspfield As Integer = CInt(Mid$(entirevalue, 1, start - 1))
                 Dim dataremainder As String = Mid$(entirevalue, start + 1)
                 start = InStr(1, dataremainder, ",", CompareMethod.Text)
-                Dim dollar As Integer = CInt(Mid$(dataremainder, 1, start - 1))
-                Dim favorcq As Integer = CInt(Mid$(dataremainder, start + 1))
+                Dim master As Integer = CInt(Mid$(dataremainder, 1, start - 1))
+                Dim dtype As Integer = CInt(Mid$(dataremainder, start + 1))
 
                 ' Splits at the first dot only. "Rec.Headline" gives record type "Rec" and field
                 ' "Headline"; any later dots stay in the field part.
@@ -464,7 +464,7 @@ err:
 
                 ' mspfield <> Nothing means a nonzero field id.
                 If cqfield <> Nothing And mspfield <> Nothing Then
-                    AddTaskFieldMapping(rectype, cqfieldbase, mspfield, dollar, favorcq)
+                    AddTaskFieldMapping(rectype, cqfieldbase, mspfield, master, dtype)
                 End If
 
 nextentry:
@@ -667,7 +667,7 @@ dne:
 
         ' disallow mapping two cq fields to the same msp field, etc.
 
-        Dim sequence_inserted_frigged As Boolean = False
+        Dim already_in_sequence As Boolean = False
 
         ' CQ field already exists as a mapping
         If ClearQuestTaskFieldIsMapped(CQRecordType, cqfield) Then
@@ -690,28 +690,29 @@ dne:
         ' record type mapping the same MSP field adds nothing to it.
         For i = 0 To mvarTaskFieldMappingSequence.Count - 1 Step 1
             If mvarTaskFieldMappingSequence(i) = mspfield Then
-                sequence_inserted_frigged = True
+                already_in_sequence = True
             End If
         Next
         ' These eleven ids are the ones CreateDefaultTaskFieldMappings maps. They are not added
-        ' one by one. Instead frig counts successful mappings to them, and AddTaskFieldMapping1
-        ' appends all eleven in a fixed order when the count reaches exactly 11.
+        ' one by one. Instead mvarDefaultMappingCount counts successful mappings to them, and
+        ' AppendDefaultFieldSequence appends all eleven in a fixed order when the count reaches
+        ' exactly 11.
         If mspfield = 188743694 Or mspfield = 188743680 Or mspfield = 188743716 Or _
                 mspfield = 188743715 Or mspfield = 188743709 Or mspfield = 188743684 Or _
                 mspfield = 188743711 Or mspfield = 188743708 Or mspfield = 188743682 Or _
                 mspfield = 188743721 Or mspfield = 188743722 Then
-            frig = frig + 1
+            mvarDefaultMappingCount = mvarDefaultMappingCount + 1
         Else
-            If Not sequence_inserted_frigged Then
+            If Not already_in_sequence Then
                 mvarTaskFieldMappingSequence.Add(mspfield)
             End If
         End If
 
 
-        ' frig only ever grows in this class, so the fixed block is appended at most once per
-        ' ProjectProxy. Defaults for one record type reach 11; a second record type takes the
-        ' count to 22 without appending again.
-        If frig = 11 Then AddTaskFieldMapping1()
+        ' mvarDefaultMappingCount only ever grows in this class, so the fixed block is appended at
+        ' most once per ProjectProxy. Defaults for one record type reach 11; a second record type
+        ' takes the count to 22 without appending again.
+        If mvarDefaultMappingCount = 11 Then AppendDefaultFieldSequence()
 
         Return True
 
@@ -1034,7 +1035,7 @@ err:
         Dim dummy As ClearQuestOleServer.OAdEntity
         ' True means no dummy has been built yet. It flips to False once the dummy is built, so at
         ' most one entity is built per call, and only if such a field exists.
-        Dim dummy_created As Boolean = True
+        Dim dummy_needed As Boolean = True
 
         For Each fn In entityDefObj.GetFieldDefNames()
             ' Is this field already mapped?
@@ -1045,8 +1046,8 @@ err:
                         ftype = 3 Or _
                         ftype = 4 Then
                     ' Create a dummy entity only for the first such field
-                    If dummy_created Then
-                        dummy_created = False
+                    If dummy_needed Then
+                        dummy_needed = False
                         dummy = GetEntityForValidFieldValues(EntityDefName)
                     End If
                     Dim vfv As Object
@@ -1061,7 +1062,7 @@ err:
             End If ' AlreadyMapped
         Next
         ' The dummy was only needed to read choice lists and is reverted, never committed.
-        If Not dummy_created Then dummy.Revert()
+        If Not dummy_needed Then dummy.Revert()
 
         Return ht
 
@@ -3031,31 +3032,31 @@ nextentry:
 #End Region
 
 
-#Region "Update fxn meanwhile"
+#Region "Default field sequence"
     ''' <summary>
     ''' Appends the eleven default MSP field ids to the sequence in a fixed order. The same ids must
     ''' stay listed in AddTaskFieldMapping's check, or the count there never reaches 11.
     ''' </summary>
-    Public Function AddTaskFieldMapping1() As Boolean
-        mvarTaskFieldMappingSequence1.Add(188743694)
-        mvarTaskFieldMappingSequence1.Add(188743680)
-        mvarTaskFieldMappingSequence1.Add(188743716)
-        mvarTaskFieldMappingSequence1.Add(188743715)
-        mvarTaskFieldMappingSequence1.Add(188743709)
-        mvarTaskFieldMappingSequence1.Add(188743684)
-        mvarTaskFieldMappingSequence1.Add(188743711)
-        mvarTaskFieldMappingSequence1.Add(188743708)
-        mvarTaskFieldMappingSequence1.Add(188743682)
-        mvarTaskFieldMappingSequence1.Add(188743721)
-        mvarTaskFieldMappingSequence1.Add(188743722)
+    Public Function AppendDefaultFieldSequence() As Boolean
+        mvarDefaultFieldSequence.Add(188743694)
+        mvarDefaultFieldSequence.Add(188743680)
+        mvarDefaultFieldSequence.Add(188743716)
+        mvarDefaultFieldSequence.Add(188743715)
+        mvarDefaultFieldSequence.Add(188743709)
+        mvarDefaultFieldSequence.Add(188743684)
+        mvarDefaultFieldSequence.Add(188743711)
+        mvarDefaultFieldSequence.Add(188743708)
+        mvarDefaultFieldSequence.Add(188743682)
+        mvarDefaultFieldSequence.Add(188743721)
+        mvarDefaultFieldSequence.Add(188743722)
 
         For i As Integer = 0 To 10
-            Me.TaskFieldMappingSequence.Add(Me.TaskFieldMappingSequence1(i))
+            Me.TaskFieldMappingSequence.Add(Me.DefaultFieldSequence(i))
         Next
         Return True
     End Function
 
-    Private frig As Integer
+    Private mvarDefaultMappingCount As Integer
 
 #End Region
 

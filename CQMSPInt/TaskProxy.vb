@@ -650,20 +650,20 @@ deleteerror:
     End Function
 
     Public Function getModifyActionTypeName(ByVal entitydefobj As ClearQuestOleServer.OAdEntityDef) As String
-        Dim a_X As Object
+        Dim actiondefname As Object
         Dim mypropinstring As String
         Dim myproptype As String
         Dim myActionName As String = ""
         Dim arr As Object
 
         arr = entitydefobj.GetActionDefNames()
-        For Each a_X In arr
-            myproptype = CStr(entitydefobj.GetActionDefType(a_X))
+        For Each actiondefname In arr
+            myproptype = CStr(entitydefobj.GetActionDefType(actiondefname))
             ' Returns the first action whose type is 2, or "" when none matches. Callers treat ""
             ' as failure.
             If CDbl(myproptype) = 2 Then
-                mvarProjectProxy.Session.OutputDebugString(a_X)
-                myActionName = a_X
+                mvarProjectProxy.Session.OutputDebugString(actiondefname)
+                myActionName = actiondefname
                 Exit For
             End If
         Next
@@ -671,18 +671,18 @@ deleteerror:
     End Function
 
     Public Function getDeleteActionTypeName(ByVal entitydefobj As ClearQuestOleServer.OAdEntityDef) As String
-        Dim a_X As Object
+        Dim actiondefname As Object
         Dim myproptype As String
         Dim myActionName As String = ""
         Dim arr As Object
 
         arr = entitydefobj.GetActionDefNames()
-        For Each a_X In arr
-            myproptype = CStr(entitydefobj.GetActionDefType(a_X))
+        For Each actiondefname In arr
+            myproptype = CStr(entitydefobj.GetActionDefType(actiondefname))
             ' Same search as getModifyActionTypeName, matching type 7.
             If CDbl(myproptype) = 7 Then
-                mvarProjectProxy.Session.OutputDebugString(a_X)
-                myActionName = a_X
+                mvarProjectProxy.Session.OutputDebugString(actiondefname)
+                myActionName = actiondefname
                 Exit For
             End If
         Next
@@ -733,15 +733,15 @@ deleteerror:
             If mvarProjectProxy.CreateAllResources = True Then
                 MSPRes = mvarProjectProxy.CreateMSPResourceForCQUser(CQUser)
             Else
-                Dim frmStr As New frmSelectResource(mvarProjectProxy, CQUser)
-                frmStr.ShowDialog()
-                If frmStr.CreateAllResources = True Then
+                Dim frmRes As New frmSelectResource(mvarProjectProxy, CQUser)
+                frmRes.ShowDialog()
+                If frmRes.CreateAllResources = True Then
                     mvarProjectProxy.CreateAllResources = True
                 End If
-                If mvarProjectProxy.CreateAllResources = True Or frmStr.CreateNewResource = True Then
+                If mvarProjectProxy.CreateAllResources = True Or frmRes.CreateNewResource = True Then
                     MSPRes = mvarProjectProxy.CreateMSPResourceForCQUser(CQUser)
-                ElseIf frmStr.MapResource = True Then
-                    MSPRes = frmStr.ResourceToMap
+                ElseIf frmRes.MapResource = True Then
+                    MSPRes = frmRes.ResourceToMap
                     ' The mapped resource is renamed to the CQ user, so the name comparisons in
                     ' PushOwnerToCQ and SynchronizeOwner find them equal next time.
                     MSPRes.Name = CQUser

@@ -148,20 +148,20 @@ Public Class frmConvertFileFormat
 
         ' An unnamed column counts as in use if it has a formula, a value list, or a value on any
         ' task. An error in one check moves on to the next check.
-        On Error GoTo L0
+        On Error GoTo ErrorGettingFormula
         formula = mvarApp.CustomFieldGetFormula(id)
         If (formula <> "") Then Exit Sub
 
-L0:
+ErrorGettingFormula:
         On Error GoTo -1
-        On Error GoTo L1
+        On Error GoTo ErrorGettingValue
         formula = mvarApp.CustomFieldValueListGetItem(id, MSProject.PjValueListItem.pjValueListValue, 1)
         If formula <> "" Then Exit Sub
 
-L1:
+ErrorGettingValue:
         On Error GoTo -1
-        On Error GoTo L2
-        ' An error while scanning tasks jumps to L2, so the column is listed as available.
+        On Error GoTo SkipField
+        ' An error while scanning tasks jumps to SkipField, so the column is listed as available.
         Dim proj As MSProject.Project = mvarApp.ActiveProject
         Dim tsk As MSProject.Task
 
@@ -170,7 +170,7 @@ L1:
             If (formula <> "") Then Exit Sub
         Next
 
-L2:
+SkipField:
         Me.lstAvailable.Items.Add(name)
         Me.lstAvailableData.Add(name, id)
     End Sub

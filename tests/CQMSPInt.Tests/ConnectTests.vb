@@ -15,11 +15,11 @@ Public Class ConnectTests
             Assert.Equal(1, tools.Controls.Cast(Of Office.CommandBarControl)().Count(Function(c) c.Tag = "ClearQuest"))
 
             host.Link()
-            Dim app As CCINTSVRLib.CQApplication = CQMSPInt.ClearQuestInterface.cqint_session
+            Dim app As CCINTSVRLib.CQApplication = CQMSPInt.ClearQuestInterface.cqint_app
             Assert.Equal(1, app.Sessions.Count)
             host.Addin.OnBeginShutdown(New Object() {})
             Assert.Equal(0, app.Sessions.Count)
-            Assert.Null(CQMSPInt.ClearQuestInterface.cqint_session)
+            Assert.Null(CQMSPInt.ClearQuestInterface.cqint_app)
         End Using
     End Sub
 End Class

@@ -43,7 +43,7 @@ Public Class ConvertTests
                 host.Click("ClearQuestSynchronize", ui)
             End Using
             Assert.True(host.Project.Saved)
-            Assert.Null(CQMSPInt.ClearQuestInterface.cqint_session)
+            Assert.Null(CQMSPInt.ClearQuestInterface.cqint_app)
         End Using
     End Sub
 

@@ -30,7 +30,7 @@ Public Class LinkTests
         Using host As New Host(file), ui As New UI(UI.Answer("OK"))
             host.Click("ClearQuestLink", ui)
             Assert.Equal({ResStringFormatted("errAlreadyLinked", IO.Path.GetFileName(file), "SAMPL")}, ui.Messages)
-            Assert.Equal(1, CQMSPInt.ClearQuestInterface.cqint_session.Sessions.Count)
+            Assert.Equal(1, CQMSPInt.ClearQuestInterface.cqint_app.Sessions.Count)
         End Using
         IO.File.Delete(file)
     End Sub

@@ -82,7 +82,7 @@ Public Class SyncTests
             End Using
             Assert.Equal("CQ headline", t.Name)
             ' The run's own session (the newest) never opened a record for edit.
-            Dim s As CCINTSVRLib.CQSession = CQMSPInt.ClearQuestInterface.cqint_session.Sessions.Cast(Of Object)().Last()
+            Dim s As CCINTSVRLib.CQSession = CQMSPInt.ClearQuestInterface.cqint_app.Sessions.Cast(Of Object)().Last()
             Assert.Null(s.OAdSession.NameValue("CQMSPIntRO"))
         End Using
     End Sub
