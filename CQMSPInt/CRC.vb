@@ -1,15 +1,13 @@
 ''' <summary>
-''' Table-driven CRC-32. The default seed sums to &amp;HEDB88320 and the default precondition sums
-''' to -1 (&amp;HFFFFFFFF).
+''' Table-driven CRC-32.
 ''' </summary>
 Module CRC
   Private Crc32Table(255) As Integer     ' Table for Crc calc
   Private Crc32TableInitialized As Boolean
   Private Crc32Precondition As Integer
 
-  Public Function InitCrc32(Optional ByVal Seed As Integer = &H8320 _
-      + &HEDB80000, Optional ByVal Precondition As Integer = &HFFFF _
-      + &HFFFF0000) As Integer
+  Public Function InitCrc32(Optional ByVal Seed As Integer = &HEDB88320, _
+      Optional ByVal Precondition As Integer = &HFFFFFFFF) As Integer
     On Error Resume Next
 
     Dim i As Integer, j As Integer, Value As Integer, Temp As Integer

@@ -63,10 +63,9 @@ Public Class ClearQuestSynchronizer
         Dim rs As Object
         Dim query As Object
         Dim filternode As Object
-        Dim Mode As Integer = 0
+        Dim Mode As Integer = TaskProxy.SYNCH_BIDIRECTIONAL
 
-        ' The direction is locked while the run is in progress. Mode 0 means both directions, 1
-        ' means ClearQuest only and 2 means Project only.
+        ' The direction is locked while the run is in progress.
         frm.rbtnBoth.Enabled = False
         frm.rbtnCQOnly.Enabled = False
         frm.rbtnMSPOnly.Enabled = False
@@ -79,9 +78,9 @@ Public Class ClearQuestSynchronizer
         frm.progress.Maximum = mvarLinkedTasks.Count
 
         If frm.rbtnCQOnly.Checked Then
-            Mode = 1
+            Mode = TaskProxy.SYNCH_TO_CLEARQUEST
         ElseIf frm.rbtnMSPOnly.Checked Then
-            Mode = 2
+            Mode = TaskProxy.SYNCH_TO_MSPROJECT
         End If
 
         For Each t In mvarLinkedTasks.Values
@@ -112,8 +111,9 @@ Public Class ClearQuestSynchronizer
                 tp.Entity = mvarProjectProxy.Session.GetEntity(tp.CQEntityDef, tp.CQEntityID)
                 tp.Init(Nothing, "")
                 tp.PrepareForDataExchange()
-                ' Mode 2 never opens the record for edit. The other modes need edit rights.
-                If (Mode <> 2) AndAlso tp.EditEntity Then
+                ' Updating Project only never opens the record for edit. The other modes need edit
+                ' rights.
+                If (Mode <> TaskProxy.SYNCH_TO_MSPROJECT) AndAlso tp.EditEntity Then
                     If tp.Synchronize(frm, Mode) Then
                         ' The record is committed only when it actually changed. Otherwise the
                         ' edit is reverted to release it.
@@ -126,7 +126,7 @@ Public Class ClearQuestSynchronizer
                         tp.RevertEntity()
                     End If
                     tp.PackCQData(False)
-                ElseIf Mode = 2 Then
+                ElseIf Mode = TaskProxy.SYNCH_TO_MSPROJECT Then
                     tp.Synchronize(frm, Mode)
                     tp.PackCQData(False)
                 Else

@@ -189,7 +189,7 @@ NOTADATE:
         ' Return: None
 
         ' Check if field is read only, skip if true
-        If MSPFieldID = 188743729 Then
+        If MSPFieldID = PjField.pjTaskResourceNames Then
             Return Nothing
         End If
 
@@ -352,7 +352,7 @@ IMPORTNOCHANGE:
         tmpMSPFieldValue = MSPValue
 
         ' Check for truncation of task name if we are dealing with the task name field
-        If MSPFieldID = 188743694 Then              ' PjField.pjTaskName --> Weirdly Microsoft doesn't import this into VBasic correctly.
+        If MSPFieldID = PjField.pjTaskName Then
             ' Task names over 125 characters are cut before comparing and sending. For example, a
             ' 130-character name goes to CQ as its first 125 characters, with a warning on every
             ' export.
@@ -419,7 +419,7 @@ DATECONVERTED:
     ''' </summary>
     Public Function Synchronize(ByVal frm As frmProgress) As Boolean
         If BothChanged() Then
-            If Precedence = 0 Then
+            If Precedence = enumPrecedence.AskUserPrecedence Then
                 ' One modal dialog is shown for each conflicting field.
                 Using CRForm As New frmConflictResolution(Me)
                     CRForm.ShowDialog()
@@ -431,9 +431,9 @@ DATECONVERTED:
                         Return False
                     End If
                 End Using
-            ElseIf Precedence = 1 Then
+            ElseIf Precedence = enumPrecedence.CQPrecedence Then
                 PullFromCQ(frm)
-            ElseIf Precedence = 2 Then
+            ElseIf Precedence = enumPrecedence.MSPPrecedence Then
                 PushToCQ(frm)
             End If
             Return True
@@ -484,7 +484,7 @@ DATECONVERTED:
     ''' <summary>
     ''' A new proxy lets CQ win conflicts without asking.
     ''' </summary>
-    Private mvarPrecedence As Integer = 1
+    Private mvarPrecedence As Integer = enumPrecedence.CQPrecedence
 
 End Class 'FieldProxy
 

@@ -1042,9 +1042,9 @@ err:
             If Not ClearQuestTaskFieldIsMapped(EntityDefName, fn) Then
                 ftype = entityDefObj.GetFieldDefType(fn)
                 ' String, integer and date/time fields
-                If ftype = 1 Or _
-                        ftype = 3 Or _
-                        ftype = 4 Then
+                If ftype = DTYPE_STRING Or _
+                        ftype = DTYPE_INT Or _
+                        ftype = DTYPE_DATE_TIME Then
                     ' Create a dummy entity only for the first such field
                     If dummy_needed Then
                         dummy_needed = False
@@ -1055,7 +1055,7 @@ err:
                     If vfv Is Nothing Then
                         ht.Add(fn, ftype)
                     Else
-                        ht.Add(fn, 20)
+                        ht.Add(fn, DTYPE_SPECIAL)
                     End If
 
                 End If
@@ -2037,7 +2037,7 @@ doneerr:
         Next
 
         ' Set before RecordLinkData, because WriteProperties persists mvarFileFormatVersion.
-        mvarFileFormatVersion = 2
+        mvarFileFormatVersion = CURRENT_FILE_FORMAT_VERSION
 
 
         RecordLinkData(mvarTaskCQEntityIDField, mvarTaskCQEntityDefField, mvarTaskCQDataField, DataField2, DataField3, mvarCQCallerID, mvarCQDatabaseName)

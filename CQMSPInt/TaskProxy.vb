@@ -3,10 +3,6 @@ Imports CQMSPInt.CRC
 Imports CQMSPInt.ClearQuestInterface
 
 Public Class TaskProxy
-    ''' <summary>
-    ''' SynchronizeOwner and SynchronizeParent compare these values as the literals 0 and 1, so the
-    ''' values must not change.
-    ''' </summary>
     Public Const SYNCH_BIDIRECTIONAL = 0
     Public Const SYNCH_TO_CLEARQUEST = 1
     Public Const SYNCH_TO_MSPROJECT = 2
@@ -175,13 +171,13 @@ Public Class TaskProxy
             If fldMap.CQRecordType = EntityDef Then
                 Dim ft As VariantType
 
-                If fldMap.DataType = 1 Then
+                If fldMap.DataType = DTYPE_STRING Then
                     ft = VariantType.String
-                ElseIf fldMap.DataType = 3 Then
+                ElseIf fldMap.DataType = DTYPE_INT Then
                     ft = VariantType.Integer
-                ElseIf fldMap.DataType = 5 Then
+                ElseIf fldMap.DataType = DTYPE_PERCENTAGE Then
                     ft = VariantType.UserDefinedType
-                ElseIf fldMap.DataType = 4 Then
+                ElseIf fldMap.DataType = DTYPE_DATE_TIME Then
                     ft = VariantType.Date
                 Else
                     ' Data type codes other than the four listed are handled as strings.
@@ -870,13 +866,13 @@ deleteerror:
 
         ' In bidirectional mode CQ wins whenever its owner CRC differs from the stored one, even
         ' if the task's owner also changed. Otherwise the task's owner is pushed.
-        If SynchType = 0 Then
+        If SynchType = SYNCH_BIDIRECTIONAL Then
             If CQCRC <> mvarOwnerCRC Then
                 Return PullOwnerFromCQ(frm)
             Else
                 Return PushOwnerToCQ(frm)
             End If
-        ElseIf SynchType = 1 Then
+        ElseIf SynchType = SYNCH_TO_CLEARQUEST Then
             Return PushOwnerToCQ(frm)
         Else
             Return PullOwnerFromCQ(frm)
@@ -991,13 +987,13 @@ PushParentErr:
 
         ' Same rule as SynchronizeOwner: a CQ parent whose CRC differs from the stored one is
         ' pulled, otherwise the task's parent is pushed.
-        If SynchType = 0 Then
+        If SynchType = SYNCH_BIDIRECTIONAL Then
             If CQCRC <> mvarParentCRC Then
                 Return PullParentFromCQ(frm)
             Else
                 Return PushParentToCQ(frm)
             End If
-        ElseIf SynchType = 1 Then
+        ElseIf SynchType = SYNCH_TO_CLEARQUEST Then
             Return PushParentToCQ(frm)
         Else
             Return PullParentFromCQ(frm)

@@ -5,8 +5,8 @@ Partial Public Class frmCreateMapping
     Public Cancelled As Boolean = True
     Public CQField As String = ""
     Public MSPField As Integer = 0
-    Public Master As Integer = 0
-    Public DType As Integer = 1
+    Public Master As Integer = enumPrecedence.AskUserPrecedence
+    Public DType As Integer = DTYPE_STRING
 
     Private mvarProjectProxy As ProjectProxy
     Private mvarValidCQFields As Hashtable
@@ -69,11 +69,11 @@ Partial Public Class frmCreateMapping
         Me.lbxMSPFields.Items.Clear()
         For Each i In mvarValidMSPFields.Keys
             If Not mvarProjectProxy.ProjectTaskFieldIsMapped(mvarCQRecordType, i) Then
-                ' An MSP field of type 20 accepts any tracker type except 4 (date/time), and MSP
-                ' type 5 accepts tracker type 3; other types must match exactly.
+                ' A special MSP field accepts any tracker type except date/time, and a percentage
+                ' field accepts an integer; other types must match exactly.
                 If mvarValidMSPFields.Item(i) = dtype _
-                 Or (mvarValidMSPFields.Item(i) = 20 And dtype <> 4) _
-                 Or (mvarValidMSPFields.Item(i) = 5 And dtype = 3) Then
+                 Or (mvarValidMSPFields.Item(i) = DTYPE_SPECIAL And dtype <> DTYPE_DATE_TIME) _
+                 Or (mvarValidMSPFields.Item(i) = DTYPE_PERCENTAGE And dtype = DTYPE_INT) Then
                     Name = mvarProjectProxy.GetFieldName(i)
                     Me.lbxMSPFields.Items.Add(Name)
                 End If
@@ -111,19 +111,19 @@ Partial Public Class frmCreateMapping
 
             Me.CQField = cqf
             Me.MSPField = mspf
-            ' Master is 0 to ask the user, 1 when the tracker wins and 2 when the plan wins.
-            Me.Master = 0
-            If Me.rbtnCQ.Checked Then Me.Master = 1
-            If Me.rbtnMSP.Checked Then Me.Master = 2
+            Me.Master = enumPrecedence.AskUserPrecedence
+            If Me.rbtnCQ.Checked Then Me.Master = enumPrecedence.CQPrecedence
+            If Me.rbtnMSP.Checked Then Me.Master = enumPrecedence.MSPPrecedence
 
-            ' A tracker field of type 20 is recorded as type 1 (string).
-            If mvarValidCQFields.Item(Me.CQField) = 20 Then
-                Me.DType = 1
+            ' A special tracker field is recorded as a string.
+            If mvarValidCQFields.Item(Me.CQField) = DTYPE_SPECIAL Then
+                Me.DType = DTYPE_STRING
             Else
                 Me.DType = mvarValidCQFields.Item(Me.CQField)
-                ' A tracker type 3 field paired with an MSP type 5 field is recorded as type 5.
-                If Me.DType = 3 And mvarValidMSPFields.Item(Me.MSPField) = 5 _
-                 Then Me.DType = 5
+                ' A tracker integer field paired with an MSP percentage field is recorded as a
+                ' percentage.
+                If Me.DType = DTYPE_INT And mvarValidMSPFields.Item(Me.MSPField) = DTYPE_PERCENTAGE _
+                 Then Me.DType = DTYPE_PERCENTAGE
             End If
 
             Me.Cancelled = False
@@ -142,13 +142,13 @@ Partial Public Class frmCreateMapping
 
         dtype = CType(mvarValidCQFields.Item(Me.lbxCQFields.SelectedItem), Integer)
         PopulateMSPFields(dtype)
-        If dtype = 3 Or dtype = 5 Then
+        If dtype = DTYPE_INT Or dtype = DTYPE_PERCENTAGE Then
             typeName = I18N.ResString("strDataTypeInteger")
-        ElseIf dtype = 1 Then
+        ElseIf dtype = DTYPE_STRING Then
             typeName = I18N.ResString("strDataTypeString")
-        ElseIf dtype = 4 Then
+        ElseIf dtype = DTYPE_DATE_TIME Then
             typeName = I18N.ResString("strDataTypeDateTime")
-        ElseIf dtype = 20 Then
+        ElseIf dtype = DTYPE_SPECIAL Then
             typeName = I18N.ResString("strDataTypeSpecial")
         Else
             typeName = I18N.ResString("strDataTypeNA")

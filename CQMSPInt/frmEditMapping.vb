@@ -19,13 +19,12 @@ Public Class frmEditMapping
         mvarMSPField = mspfield
         mvarPrecedence = master
 
-        ' 0 asks the user, 1 lets the tracker's value win and 2 the scheduler's; any other value
-        ' leaves no option checked.
-        If mvarPrecedence = 0 Then
+        ' Any other value leaves no option checked.
+        If mvarPrecedence = enumPrecedence.AskUserPrecedence Then
             rbtnAsk.Checked = True
-        ElseIf mvarPrecedence = 1 Then
+        ElseIf mvarPrecedence = enumPrecedence.CQPrecedence Then
             rbtnCQ.Checked = True
-        ElseIf mvarPrecedence = 2 Then
+        ElseIf mvarPrecedence = enumPrecedence.MSPPrecedence Then
             rbtnMSP.Checked = True
         End If
 
