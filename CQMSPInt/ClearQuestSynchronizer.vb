@@ -55,7 +55,7 @@ Public Class ClearQuestSynchronizer
 
     Public Function OnStart(ByVal frm As frmProgress)
         Dim index As Integer
-        Dim doIt As Boolean = True, oldcursor As Cursor
+        Dim oldcursor As Cursor
 
         'Synchronize each linked task
         Dim t As MSProject.Task
@@ -87,7 +87,7 @@ Public Class ClearQuestSynchronizer
             ' DoEvents lets a Stop click run OnStop between tasks. The cancel flag is checked
             ' next, so the task in progress always finishes.
             System.Windows.Forms.Application.DoEvents()
-            If mvarCancel = doIt Then Exit For
+            If mvarCancel Then Exit For
             index += 1
             frm.progress.Value = index
             tp = New TaskProxy(t, mvarProjectProxy)

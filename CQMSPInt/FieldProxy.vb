@@ -223,11 +223,8 @@ NOTADATE:
                 GoTo IMPORTNOCHANGE
             End If
 
-            'check if CQ value is empty string
-            Dim YYYYMMDD As String = mvarCQFieldValue
-
             ' An empty CQ date clears the Project field, and the CRC of "" becomes the baseline.
-            If YYYYMMDD = "" Then
+            If mvarCQFieldValue = "" Then
                 'empty date
                 'could be use case of closing tasks
                 'set empty date in MSP
@@ -240,7 +237,7 @@ NOTADATE:
                 MSPValue = ""
 
                 ' Do the CRC from the CQFieldValue string and save it off in a public structure
-                mvarChecksum = CRC.GenCrc32(YYYYMMDD)
+                mvarChecksum = CRC.GenCrc32(mvarCQFieldValue)
                 GoTo IMPORTDONE
             End If
 

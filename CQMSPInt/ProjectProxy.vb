@@ -1761,11 +1761,10 @@ noset:
     ' Get an OAdEntity for reading valid field values.
     ' So Revert() must be called on an entity returned by this func.
     Public Function GetEntityForValidFieldValues(ByVal EntityDef As String) As ClearQuestOleServer.OAdEntity
-        Dim truthy As Boolean = True
         Dim result As ClearQuestOleServer.OAdEntity
         Dim _sess As ClearQuestOleServer.Session
         _sess = Session
-        If _sess.CanSubmit(EntityDef) = truthy Then
+        If _sess.CanSubmit(EntityDef) Then
             result = _sess.BuildEntity(EntityDef)
         Else
             ' Find an existing record of this record type

@@ -1,4 +1,3 @@
-Imports CQMSPInt.Application
 Imports CQMSPInt.CRC
 Imports CQMSPInt.ClearQuestInterface
 
@@ -397,21 +396,19 @@ errBadEntitydef:
             For i As Integer = 0 To .Count - 1
                 Dim fldPrxy As FieldProxy = mvarFieldProxies.Item(.Item(i))
                 If Not fldPrxy Is Nothing Then
-                    If Not fldPrxy Is Nothing Then
-                        ' Only bidirectional mode checks the per-field result. In one-way modes a
-                        ' failed field does not stop the rest.
-                        If SynchType = SYNCH_BIDIRECTIONAL Then
-                            If fldPrxy.Synchronize(frm) = False Then Return False
-                        ElseIf SynchType = SYNCH_TO_CLEARQUEST Then
-                            fldPrxy.PushToCQ(frm)
-                        ElseIf SynchType = SYNCH_TO_MSPROJECT Then
-                            fldPrxy.PullFromCQ(frm)
-                        Else
-                            ' Any other SynchType value fails at the first mapped field, while
-                            ' SynchronizeOwner and SynchronizeParent treat such a value as a pull
-                            ' from CQ.
-                            Return False
-                        End If
+                    ' Only bidirectional mode checks the per-field result. In one-way modes a
+                    ' failed field does not stop the rest.
+                    If SynchType = SYNCH_BIDIRECTIONAL Then
+                        If fldPrxy.Synchronize(frm) = False Then Return False
+                    ElseIf SynchType = SYNCH_TO_CLEARQUEST Then
+                        fldPrxy.PushToCQ(frm)
+                    ElseIf SynchType = SYNCH_TO_MSPROJECT Then
+                        fldPrxy.PullFromCQ(frm)
+                    Else
+                        ' Any other SynchType value fails at the first mapped field, while
+                        ' SynchronizeOwner and SynchronizeParent treat such a value as a pull
+                        ' from CQ.
+                        Return False
                     End If
                 End If
             Next
@@ -647,17 +644,14 @@ deleteerror:
 
     Public Function getModifyActionTypeName(ByVal entitydefobj As ClearQuestOleServer.OAdEntityDef) As String
         Dim actiondefname As Object
-        Dim mypropinstring As String
-        Dim myproptype As String
         Dim myActionName As String = ""
         Dim arr As Object
 
         arr = entitydefobj.GetActionDefNames()
         For Each actiondefname In arr
-            myproptype = CStr(entitydefobj.GetActionDefType(actiondefname))
             ' Returns the first action whose type is 2, or "" when none matches. Callers treat ""
             ' as failure.
-            If CDbl(myproptype) = 2 Then
+            If entitydefobj.GetActionDefType(actiondefname) = 2 Then
                 mvarProjectProxy.Session.OutputDebugString(actiondefname)
                 myActionName = actiondefname
                 Exit For
@@ -668,15 +662,13 @@ deleteerror:
 
     Public Function getDeleteActionTypeName(ByVal entitydefobj As ClearQuestOleServer.OAdEntityDef) As String
         Dim actiondefname As Object
-        Dim myproptype As String
         Dim myActionName As String = ""
         Dim arr As Object
 
         arr = entitydefobj.GetActionDefNames()
         For Each actiondefname In arr
-            myproptype = CStr(entitydefobj.GetActionDefType(actiondefname))
             ' Same search as getModifyActionTypeName, matching type 7.
-            If CDbl(myproptype) = 7 Then
+            If entitydefobj.GetActionDefType(actiondefname) = 7 Then
                 mvarProjectProxy.Session.OutputDebugString(actiondefname)
                 myActionName = actiondefname
                 Exit For
@@ -841,7 +833,6 @@ deleteerror:
     Public Function SynchronizeOwner(ByVal frm As frmProgress, _
         ByVal SynchType As Integer) As Boolean
 
-        Dim MSPCRC As Integer
         Dim CQCRC As Integer
         Dim strMSPResource As String
         Dim strCQValue As String
@@ -862,7 +853,6 @@ deleteerror:
         End If
 
         CQCRC = CRC.GenCrc32(strCQValue)
-        MSPCRC = CRC.GenCrc32(strMSPResource)
 
         ' In bidirectional mode CQ wins whenever its owner CRC differs from the stored one, even
         ' if the task's owner also changed. Otherwise the task's owner is pushed.
@@ -897,13 +887,8 @@ ReloadError:
     Public Function PushParentToCQ(ByVal frm As frmProgress) As Boolean
         On Error GoTo PushParentErr
         Dim strNewParent As String
-        Dim strOldParent As String
         Dim strCQParent As String
-        Dim ParentID As Long
-        Dim NewParentData As String
-        Dim CQRecordType As String
         Dim strRetValue As String
-        Dim errCaption As String
         strNewParent = Me.Parent
         strCQParent = ClearQuestInterface.GetEntityFieldString(mvarEntity, Me.ProjectProxy.CQParentReferenceField)
 
@@ -934,13 +919,7 @@ PushParentErr:
 
     Public Function PullParentFromCQ(ByVal frm As frmProgress) As Boolean
         Dim strNewParent As String
-        Dim strOldParent As String
         Dim strCQParent As String
-        Dim ParentID As Long
-        Dim NewParentData As String
-        Dim CQRecordType As String
-        Dim strRetValue As String
-        Dim errCaption As String
 
         strNewParent = Me.Parent
         strCQParent = ClearQuestInterface.GetEntityFieldString(mvarEntity, Me.ProjectProxy.CQParentReferenceField)
@@ -969,9 +948,7 @@ PushParentErr:
         ByVal SynchType As Integer)
 
         Dim strNewParent As String
-        Dim strOldParent As String
         Dim strCQParent As String
-        Dim MSPCRC As Integer
         Dim CQCRC As Integer
 
         strNewParent = Me.Parent
@@ -983,7 +960,6 @@ PushParentErr:
         End If
 
         CQCRC = CRC.GenCrc32(strCQParent)
-        MSPCRC = CRC.GenCrc32(strNewParent)
 
         ' Same rule as SynchronizeOwner: a CQ parent whose CRC differs from the stored one is
         ' pulled, otherwise the task's parent is pushed.

@@ -12,7 +12,6 @@ Partial Public Class frmCreateMapping
     Private mvarValidCQFields As Hashtable
     Private mvarValidMSPFields As Hashtable
     Private mvarCQRecordType As String
-    Private mvarWeChanged As Boolean = False
 
     Public Sub New(ByVal proxy As ProjectProxy, ByVal CQRecordType As String)
         MyBase.New()

@@ -88,7 +88,7 @@ Public Class frmFieldMapping
                 ' Keys have the form "RecordType.CQField", for example "Defect.Owner". Edit and
                 ' delete use this text directly as the mapping key.
                 li = New ListViewItem(k)
-                msField = mvarProjectProxy.GetFieldName(CType(mvarProjectProxy.TaskFieldMappings(k).MSPField, Integer))
+                msField = mvarProjectProxy.GetFieldName(mvarProjectProxy.TaskFieldMappings(k).MSPField)
                 If mvarProjectProxy.TaskFieldMappings(k).Precedence = enumPrecedence.AskUserPrecedence Then
                     precedence = I18N.ResString("strPromptUser")
                 ElseIf mvarProjectProxy.TaskFieldMappings(k).Precedence = enumPrecedence.CQPrecedence Then
@@ -204,7 +204,7 @@ AddMapping_Error:
         If Not itm Is Nothing Then
             cqField = itm.SubItems(0).Text
             mspField = itm.SubItems(1).Text
-            precedence = CInt(mvarProjectProxy.TaskFieldMappings(cqField).Precedence)
+            precedence = mvarProjectProxy.TaskFieldMappings(cqField).Precedence
 
             objfrm = New frmEditMapping(cqField, mspField, precedence)
             objfrm.ShowDialog()
