@@ -1881,10 +1881,10 @@ noset:
         Else
 
             ' Find the id of the parent
-            Dim pid2 As Integer = p.ID
+            Dim parentrow As Integer = p.ID
 
             ' Position after the last descendant of p
-            Dim firstsubtask As Integer = (pid2 + CountChildren(p) + 1)
+            Dim firstsubtask As Integer = (parentrow + CountChildren(p) + 1)
 
             ' Create new task with like name
             Dim n As MSProject.Task = p.OutlineChildren.Add(c.Name, firstsubtask)

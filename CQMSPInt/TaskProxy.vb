@@ -584,21 +584,21 @@ CommitError:
 
             'to check to see if the field values have changed 
             'they would be put into fldproxy.cqvalue
-            Dim frm1 As New frmProgress
+            Dim frmUnshown As New frmProgress
             ' Changed values are pulled into the task and logged to a separate progress window, so
             ' these messages do not appear in the caller's log.
             For Each fldProxy As FieldProxy In mvarFieldProxies.Values
                 strNewValue = ClearQuestInterface.GetEntityFieldString(mvarEntity, fldProxy.CQFieldID)
                 If fldProxy.CQValue <> strNewValue Then
                     fldProxy.CQValue = strNewValue
-                    fldProxy.PullFromCQ(frm1)
+                    fldProxy.PullFromCQ(frmUnshown)
                 Else
                     'field did not change 
                 End If
             Next
             'to check if the owner changed
             If owner <> ClearQuestInterface.GetEntityFieldString(mvarEntity, "Owner") Then
-                If PullOwnerFromCQ(frm1) = False Then
+                If PullOwnerFromCQ(frmUnshown) = False Then
                     Return False
                 End If
             Else
@@ -811,13 +811,13 @@ deleteerror:
             mvarOwnerCRC = GenCrc32(OldOwner)
             Return True
         Else
-            Dim frm1 As New frmSelectUser(mvarProjectProxy, MSPOwner)
-            frm1.ShowDialog()
-            If frm1.Cancelled = True Then
+            Dim frmUser As New frmSelectUser(mvarProjectProxy, MSPOwner)
+            frmUser.ShowDialog()
+            If frmUser.Cancelled = True Then
                 Return False
             End If
             ' The resource is renamed to the chosen CQ user so that later name comparisons match.
-            MSPOwner.Name = frm1.CQUser
+            MSPOwner.Name = frmUser.CQUser
             strRetValue = mvarEntity.SetFieldValue("Owner", MSPOwner.Name)
             If strRetValue <> "" Then Return False
 
