@@ -682,7 +682,7 @@ dne:
         Dim fieldmap As New FieldMapping(CQRecordType, mspfield, cqfield, master, dtype)
         ' CQRecordType.CQField is the unique key of a task mapping
 
-        mvarTaskFieldMappings.Add(New String(CQRecordType & "." & fieldmap.CQField), fieldmap)
+        mvarTaskFieldMappings.Add(CQRecordType & "." & fieldmap.CQField, fieldmap)
 
         ' Make sure to add the new field in its proper sequence.
         Dim i As Integer

@@ -1,9 +1,9 @@
 Imports System.Linq
 
 ''' <summary>
-''' Answers the dialogs a job opens, as a user would: a timer started before the job's call hands
-''' the top shown form to the next step, which acts on it when it is the form the step waits for.
-''' The act runs through BeginInvoke, so a dialog it opens in turn is answered by the next step.
+''' Answers the dialogs a menu action opens, as a user would: a timer started before the action's
+''' call hands the top shown form to the next step, which acts on it when it is the form the step
+''' waits for. The act runs through BeginInvoke, so a dialog it opens in turn is answered by the next step.
 ''' The text of every message box answered is kept in Messages.
 ''' </summary>
 Public Class UI
